@@ -1,0 +1,57 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmsFileSepa1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tlbBtnFile_SiteXml As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tlbBtnFile_SiteRor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tlbBtnFile_SiteHtm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbpOEtc As System.Windows.Forms.TabPage
+    Friend WithEvents tbpErr As System.Windows.Forms.TabPage
+    Friend WithEvents dgvErr As SiteUrlCheck.clsDataGridView
+    Friend WithEvents dgvOImg As SiteUrlCheck.clsDataGridView
+    Friend WithEvents dgvOEtc As SiteUrlCheck.clsDataGridView
+    Friend WithEvents cmsGetUriSepa1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tlbBtnGetUrl_NewSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tlbBtnGetUrl_ReGetSave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents dlgSaveFolder As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents mnuPopup As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuPopupDspSite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsToolSepa1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents dgvOLink_No As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_Url As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_Title As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_Status As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_ErrMsg As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_PRank As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_IdxGgl As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_IdxYah As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_IdxMsn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_From As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_Dir As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_Type As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_Out As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_Sort As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvOLink_Dummy As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_No As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_Url As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_Title As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_Status As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_ErrMsg As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_PRank As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_IdxGgl As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_IdxYah As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_IdxMsn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_From As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_Dir As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_Type As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_Out As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_Sort As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNEtc_Dummy As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNImg_No As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNImg_Url As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNImg_Title As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNImg_Status As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNImg_ErrMsg As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNImg_PRank As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvNImg_IdxGgl As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

@@ -1,5 +1,5 @@
 Imports SiteUrlCheck.clsWebMultiVal
-Imports SiteUrlCheck.clsEnv.Fields
+Imports SiteUrlCheck.clsEnv
 Imports SiteUrlCheck.clsUrlUtil
 Imports System.Net
 Imports System.Threading
@@ -226,7 +226,7 @@ Public Class clsWebMultiThread
                 ' WebThreadSlp is in seconds and is spent in 100 ms slices so that window messages
                 ' keep being processed. 1.5 gives 15 slices; anything under 0.1 truncates to 0 and
                 ' falls back to a 1 ms pause.
-                Dim slp As Integer = CInt(Int(WebThreadSlp * 1000 / 100))
+                Dim slp As Integer = CInt(Int(Fields.WebThreadSlp * 1000 / 100))
                 If slp > 0 Then
                     For ii As Integer = 1 To slp
                         Thread.Sleep(100)
@@ -270,7 +270,7 @@ Public Class clsWebMultiThread
                                     ' more than 40 seconds have passed. This leaves a 10-second
                                     ' margin beyond the request's own timeout.
                                     tms = CLng(tms / 10000000)
-                                    If tms > WebTimeout + 10 Then
+                                    If tms > Fields.WebTimeout + 10 Then
                                         Try
                                             WMultiVal(i).thr.Abort()
                                         Catch Er As Exception
@@ -300,13 +300,13 @@ Public Class clsWebMultiThread
                             If WMultiVal(ii).stm > 0 Then
                                 If WMultiVal(ii).etm <= 0 Then
                                     dc = dc + 1
-                                    If dc >= WebThreadNum Then
+                                    If dc >= Fields.WebThreadNum Then
                                         Exit Do
                                     End If
                                 End If
                                 If WMultiVal(ii).ztm <= 0 Then
                                     dz = dz + 1
-                                    If dz >= WebThreadNum Then
+                                    If dz >= Fields.WebThreadNum Then
                                         Exit Do
                                     End If
                                 End If
@@ -403,7 +403,7 @@ toNext:
                 ' A trailing slash means a folder, so DefaultIndex is appended and the extension
                 ' is taken again from the new path.
                 If url.Substring(url.Length - 1, 1) = "/" Then
-                    url = url & DefaultIndex
+                    url = url & Fields.DefaultIndex
                     reqUri = New Uri(url)
                     decPath = HttpUtility.UrlDecode(reqUri.AbsolutePath)
                     stPos = decPath.LastIndexOf(".")
@@ -482,14 +482,14 @@ toNext:
 
                 CType(stReq, HttpWebRequest).UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
 
-                stReq.Timeout = WebTimeout * 1000
+                stReq.Timeout = Fields.WebTimeout * 1000
 
-                If ProxyServer <> "" Then
-                    Dim svv As String = ProxyServer
+                If Fields.ProxyServer <> "" Then
+                    Dim svv As String = Fields.ProxyServer
                     ' Proxy format is "user:pass@host:port" or just "host:port". Without "@", one
                     ' is prepended so svr(0) is empty and no credentials are set.
                     If svv.IndexOf("@") < 0 Then
-                        svv = "@" & ProxyServer
+                        svv = "@" & Fields.ProxyServer
                     End If
                     Dim svr() As String = Split(svv, "@")
                     stReq.Proxy = New WebProxy(svr(1))
@@ -617,11 +617,11 @@ toNext:
                     sulabs = ""
                     sfile = ""
                     chgUrl = ""
-                    RelFilQue(url, WebSaveFolder, DefaultIndex, idxfil, sulabs, sfile, chgUrl)
+                    RelFilQue(url, WebSaveFolder, Fields.DefaultIndex, idxfil, sulabs, sfile, chgUrl)
                     Dim savdat() As Byte = medi
 
-                    If SaveRelPath Then
-                        savdat = ChgLocalUrl(url, UrlTopDir, WebSaveFolder, DefaultIndex, medi, ctp, Nothing)
+                    If Fields.SaveRelPath Then
+                        savdat = ChgLocalUrl(url, UrlTopDir, WebSaveFolder, Fields.DefaultIndex, medi, ctp, Nothing)
                     End If
 
                     Dim vdir As String = IO.Path.GetDirectoryName(chgUrl)
@@ -733,12 +733,12 @@ toNext:
 
                 CType(stReq, HttpWebRequest).UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
 
-                stReq.Timeout = WebTimeout * 1000
+                stReq.Timeout = Fields.WebTimeout * 1000
 
-                If ProxyServer <> "" Then
-                    Dim svv As String = ProxyServer
+                If Fields.ProxyServer <> "" Then
+                    Dim svv As String = Fields.ProxyServer
                     If svv.IndexOf("@") < 0 Then
-                        svv = "@" & ProxyServer
+                        svv = "@" & Fields.ProxyServer
                     End If
                     Dim svr() As String = Split(svv, "@")
                     stReq.Proxy = New WebProxy(svr(1))
@@ -755,7 +755,7 @@ toNext:
             Return True
 File:
             If url.Substring(url.Length - 1, 1) = "/" Then
-                url = url & DefaultIndex
+                url = url & Fields.DefaultIndex
             End If
             Return File.Exists(url)
 
@@ -792,12 +792,12 @@ File:
 
                 CType(stReq, HttpWebRequest).UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
 
-                stReq.Timeout = WebTimeout * 1000
+                stReq.Timeout = Fields.WebTimeout * 1000
 
-                If ProxyServer <> "" Then
-                    Dim svv As String = ProxyServer
+                If Fields.ProxyServer <> "" Then
+                    Dim svv As String = Fields.ProxyServer
                     If svv.IndexOf("@") < 0 Then
-                        svv = "@" & ProxyServer
+                        svv = "@" & Fields.ProxyServer
                     End If
                     Dim svr() As String = Split(svv, "@")
                     stReq.Proxy = New WebProxy(svr(1))
@@ -814,7 +814,7 @@ File:
 
 File:
             If url.Substring(url.Length - 1, 1) = "/" Then
-                url = url & DefaultIndex
+                url = url & Fields.DefaultIndex
             End If
             Dim cfInf As New FileInfo(url)
             Return cfInf.Length
@@ -854,12 +854,12 @@ File:
 
                 CType(stReq, HttpWebRequest).UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
 
-                stReq.Timeout = WebTimeout * 1000
+                stReq.Timeout = Fields.WebTimeout * 1000
 
-                If ProxyServer <> "" Then
-                    Dim svv As String = ProxyServer
+                If Fields.ProxyServer <> "" Then
+                    Dim svv As String = Fields.ProxyServer
                     If svv.IndexOf("@") < 0 Then
-                        svv = "@" & ProxyServer
+                        svv = "@" & Fields.ProxyServer
                     End If
                     Dim svr() As String = Split(svv, "@")
                     stReq.Proxy = New WebProxy(svr(1))
@@ -935,12 +935,12 @@ File:
 
                 CType(stReq, HttpWebRequest).UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
 
-                stReq.Timeout = WebTimeout * 1000
+                stReq.Timeout = Fields.WebTimeout * 1000
 
-                If ProxyServer <> "" Then
-                    Dim svv As String = ProxyServer
+                If Fields.ProxyServer <> "" Then
+                    Dim svv As String = Fields.ProxyServer
                     If svv.IndexOf("@") < 0 Then
-                        svv = "@" & ProxyServer
+                        svv = "@" & Fields.ProxyServer
                     End If
                     Dim svr() As String = Split(svv, "@")
                     stReq.Proxy = New WebProxy(svr(1))

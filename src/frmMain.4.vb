@@ -25,7 +25,7 @@ Partial Public Class frmMain
         ' Runs on every activation, so all work below must be idempotent after the first pass.
         Try
             '最初のフォームが表示されていれば以降はスルー
-            If FirstDlg Then Exit Sub
+            If Fields.FirstDlg Then Exit Sub
 
             '最初だけオープン-通常１回のみ
             Static FirstFormActivFlg As Boolean = False

@@ -1,0 +1,93 @@
+Imports System.Reflection
+
+''' <summary>
+''' Runs the program's main window on a UI thread of its own, as the program starts it, and
+''' answers its modal dialogs the way a user does (a WinForms timer clicks the named button).
+''' </summary>
+Friend Module TestApp
+
+    Friend Main As frmMain
+    Private ReadOnly Answers As New Queue(Of String)
+    Friend ReadOnly Messages As New List(Of String)
+    Private Answerer As System.Windows.Forms.Timer
+
+    Friend Sub Start()
+        If Main IsNot Nothing Then Exit Sub
+        Dim shown As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                Main = SiteUrlCheck.My.MyProject.Forms.frmMain
+                                AddHandler Main.Shown, Sub() shown.Set()
+                                Answerer = New System.Windows.Forms.Timer With {.Interval = 100}
+                                AddHandler Answerer.Tick, AddressOf AnswerDialog
+                                Answerer.Start()
+                                Application.Run(Main)
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        Assert.True(shown.WaitOne(60000), "main window not shown")
+    End Sub
+
+    ''' <summary>Runs f on the UI thread.</summary>
+    Friend Function Ui(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(Main.Invoke(f), T)
+    End Function
+
+    Friend Sub Ui(ByVal a As Action)
+        Main.Invoke(a)
+    End Sub
+
+    ''' <summary>Clicks item and answers the dialogs it opens with the given buttons, in order;
+    ''' returns once the job it started has ended (no dialog open, no answer left, toolbar enabled).</summary>
+    Friend Sub Click(ByVal item As ToolStripItem, ByVal ParamArray buttons As String())
+        SyncLock Answers
+            Messages.Clear()
+            For Each b As String In buttons
+                Answers.Enqueue(b)
+            Next
+        End SyncLock
+        Main.BeginInvoke(New Action(Sub() item.PerformClick()))
+        WaitIdle()
+    End Sub
+
+    Friend Sub WaitIdle(Optional ByVal seconds As Integer = 120)
+        Dim limit As Date = Now.AddSeconds(seconds)
+        Do
+            Thread.Sleep(300)
+            Dim busy As Boolean = Ui(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal) _
+                                                  OrElse Not Main.tlbBtnGetUrl.Enabled)
+            SyncLock Answers
+                If Not busy AndAlso Answers.Count = 0 Then Exit Do
+            End SyncLock
+            Assert.True(Now < limit, "job did not end; messages: " & String.Join(" | ", Messages))
+        Loop
+        Thread.Sleep(300)
+    End Sub
+
+    Private Sub AnswerDialog(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If Not f.Modal OrElse Not f.Visible Then Continue For
+            Dim txt As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim answer As String
+            SyncLock Answers
+                If Answers.Count = 0 Then Exit Sub
+                answer = Answers.Dequeue()
+                If txt IsNot Nothing Then Messages.Add(CStr(txt.GetValue(f)))
+            End SyncLock
+            Dim btn As Button = FindButton(f, answer)
+            Assert.True(btn IsNot Nothing, "no button " & answer & " on " & f.Text)
+            btn.PerformClick()
+            Exit Sub
+        Next
+    End Sub
+
+    Private Function FindButton(ByVal c As Control, ByVal text As String) As Button
+        For Each child As Control In c.Controls
+            If TypeOf child Is Button AndAlso child.Text.Replace("&", "") = text Then Return child
+            Dim b As Button = FindButton(child, text)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+End Module

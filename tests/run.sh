@@ -3,7 +3,7 @@
 # (a private Xvfb with a window manager when none is given).
 set -u
 cd "$(dirname "$0")/.."
-dotnet build tests/SiteUrlCheck.Tests/SiteUrlCheck.Tests.vbproj -nologo -v q || exit 1
+dotnet build stubs/SearchStub/SearchStub.vbproj -nologo -v q && dotnet build tests/SiteUrlCheck.Tests/SiteUrlCheck.Tests.vbproj -nologo -v q || exit 1
 out=tests/SiteUrlCheck.Tests/bin/Debug/net48
 rm -rf "$out/Env" "$out/Log" "$out/Data" "$out/Html" "$out/.non"
 if [ -z "${DISPLAY:-}" ]; then

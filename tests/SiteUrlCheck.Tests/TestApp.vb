@@ -3,16 +3,28 @@ Imports System.Reflection
 ''' <summary>
 ''' Runs the program's main window on a UI thread of its own, as the program starts it, and
 ''' answers its modal dialogs the way a user does (a WinForms timer clicks the named button).
+''' Also starts the search-engine and web-site stand-in (stubs/SearchStub) serving tests/site as
+''' http://site.test/, reached through the ProxyServer setting.
 ''' </summary>
 Friend Module TestApp
 
     Friend Main As frmMain
+    Friend StubPort As Integer
     Private ReadOnly Answers As New Queue(Of String)
     Friend ReadOnly Messages As New List(Of String)
     Private Answerer As System.Windows.Forms.Timer
 
     Friend Sub Start()
         If Main IsNot Nothing Then Exit Sub
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        StubPort = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Dim stub As Process = Process.Start(New ProcessStartInfo("mono", "../../../../../stubs/SearchStub/bin/Debug/net48/SearchStub.exe " & _
+                                            StubPort & " site.test=../../../../site") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        stub.StandardOutput.ReadLine()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() stub.Kill()
+
         Dim shown As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
                                 Main = SiteUrlCheck.My.MyProject.Forms.frmMain
@@ -37,17 +49,27 @@ Friend Module TestApp
         Main.Invoke(a)
     End Sub
 
-    ''' <summary>Clicks item and answers the dialogs it opens with the given buttons, in order;
-    ''' returns once the job it started has ended (no dialog open, no answer left, toolbar enabled).</summary>
+    ''' <summary>Clicks item, answers the dialogs it opens with the given buttons in order, and
+    ''' returns once the job has ended (no dialog open, no answer left, toolbar enabled).</summary>
     Friend Sub Click(ByVal item As ToolStripItem, ByVal ParamArray buttons As String())
+        Press(item, buttons)
+        WaitIdle()
+    End Sub
+
+    ''' <summary>Clicks item and leaves its dialogs to be answered with the given buttons.</summary>
+    Friend Sub Press(ByVal item As ToolStripItem, ByVal ParamArray buttons As String())
         SyncLock Answers
-            Messages.Clear()
             For Each b As String In buttons
                 Answers.Enqueue(b)
             Next
         End SyncLock
         Main.BeginInvoke(New Action(Sub() item.PerformClick()))
-        WaitIdle()
+    End Sub
+
+    Friend Sub ClearMessages()
+        SyncLock Answers
+            Messages.Clear()
+        End SyncLock
     End Sub
 
     Friend Sub WaitIdle(Optional ByVal seconds As Integer = 120)
@@ -75,8 +97,12 @@ Friend Module TestApp
                 If txt IsNot Nothing Then Messages.Add(CStr(txt.GetValue(f)))
             End SyncLock
             Dim btn As Button = FindButton(f, answer)
-            Assert.True(btn IsNot Nothing, "no button " & answer & " on " & f.Text)
-            btn.PerformClick()
+            If btn Is Nothing Then
+                Messages.Add("no button " & answer & " on " & f.Text)
+                f.Close()
+            Else
+                btn.PerformClick()
+            End If
             Exit Sub
         Next
     End Sub
@@ -88,6 +114,12 @@ Friend Module TestApp
             If b IsNot Nothing Then Return b
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>Calls a private method of the main window.</summary>
+    Friend Function CallMain(ByVal name As String, ByVal ParamArray args As Object()) As Object
+        Dim m As MethodInfo = GetType(frmMain).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing)
+        Return Ui(Function() m.Invoke(Main, args))
     End Function
 
 End Module

@@ -87,25 +87,28 @@ Public Class CrawlTests
     End Sub
 
     <Fact>
-    Public Sub NewAndReGetSaveThePages()
+    Public Sub NewSaveCancelledThenReGetSave()
         Dim folder As String = AppDomain.CurrentDomain.BaseDirectory & "Html/saved"
+        If Directory.Exists(folder) Then Directory.Delete(folder, True)
         Directory.CreateDirectory(folder)
-        TestApp.Start()
+        Crawl(Http)
         clsEnv.Fields.SaveRelPath = True
         clsEnv.Fields.WebSaveFolder = folder
-        Crawl(Http)
+        clsEnv.Fields.WebThreadSlp = 1
         ClearMessages()
-        Click(Main.tlbBtnGetUrl_NewSave, "OK", "Yes", "OK", "OK")
-        Assert.Contains(Messages, Function(m) m.Contains("URL取得完了"))
-        Dim page1 As String = File.ReadAllText(folder & "/site.test/sub/page1.html")
-        Assert.Contains("href=""../../site.test/sjis.html""", page1)     'absolute link made relative
+        Press(Main.tlbBtnGetUrl_NewSave, "OK", "Yes", "OK")
+        Thread.Sleep(3000)
+        Click(Main.tlbBtnCancel, "Yes", "OK")
         Assert.True(File.Exists(folder & "/site.test/index.html"))
-        Assert.True(File.Exists(folder & "/site.test/img/logo.png"))
-        File.Delete(folder & "/site.test/sub/page1.html")
+        Assert.False(File.Exists(folder & "/site.test/sub/deep/page2.html"))
+        clsEnv.Fields.WebThreadSlp = 0.1
         ClearMessages()
         Click(Main.tlbBtnGetUrl_ReGetSave, "Yes", "OK", "OK")
         Assert.Contains(Messages, Function(m) m.Contains("URL取得完了"))
-        Assert.True(File.Exists(folder & "/site.test/sub/page1.html"))
+        Assert.True(File.Exists(folder & "/site.test/sub/deep/page2.html"))
+        Assert.True(File.Exists(folder & "/site.test/img/logo.png"))
+        'links to the site's own absolute URLs are rewritten to relative local paths
+        Assert.Contains("href=""../../site.test/sjis.html""", File.ReadAllText(folder & "/site.test/sub/page1.html"))
         clsEnv.Fields.SaveRelPath = False
     End Sub
 

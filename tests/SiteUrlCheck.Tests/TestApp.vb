@@ -10,7 +10,7 @@ Friend Module TestApp
 
     Friend Main As frmMain
     Friend StubPort As Integer
-    Private ReadOnly Answers As New Queue(Of String)
+    Private ReadOnly Answers As New Queue(Of Object)
     Friend ReadOnly Messages As New List(Of String)
     Private Answerer As System.Windows.Forms.Timer
 
@@ -51,15 +51,16 @@ Friend Module TestApp
 
     ''' <summary>Clicks item, answers the dialogs it opens with the given buttons in order, and
     ''' returns once the job has ended (no dialog open, no answer left, toolbar enabled).</summary>
-    Friend Sub Click(ByVal item As ToolStripItem, ByVal ParamArray buttons As String())
+    Friend Sub Click(ByVal item As ToolStripItem, ByVal ParamArray buttons As Object())
         Press(item, buttons)
         WaitIdle()
     End Sub
 
-    ''' <summary>Clicks item and leaves its dialogs to be answered with the given buttons.</summary>
-    Friend Sub Press(ByVal item As ToolStripItem, ByVal ParamArray buttons As String())
+    ''' <summary>Clicks item and leaves its dialogs to be answered: a string clicks the button of
+    ''' that text, an Action(Of Form) is run on the dialog (after the tick, as a user's own steps).</summary>
+    Friend Sub Press(ByVal item As ToolStripItem, ByVal ParamArray buttons As Object())
         SyncLock Answers
-            For Each b As String In buttons
+            For Each b As Object In buttons
                 Answers.Enqueue(b)
             Next
         End SyncLock
@@ -87,15 +88,19 @@ Friend Module TestApp
     End Sub
 
     Private Sub AnswerDialog(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToArray()
             If Not f.Modal OrElse Not f.Visible Then Continue For
             Dim txt As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Dim answer As String
+            Dim answer As Object
             SyncLock Answers
                 If Answers.Count = 0 Then Exit Sub
                 answer = Answers.Dequeue()
                 If txt IsNot Nothing Then Messages.Add(CStr(txt.GetValue(f)))
             End SyncLock
+            If TypeOf answer Is Action(Of Form) Then
+                f.BeginInvoke(answer, f)
+                Exit Sub
+            End If
             Dim btn As Button = FindButton(f, answer)
             If btn Is Nothing Then
                 Messages.Add("no button " & answer & " on " & f.Text)

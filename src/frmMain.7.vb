@@ -204,10 +204,10 @@ Partial Public Class frmMain
                             strCheckUrl = strCheckUrl.Substring(8)
                         End If
                         '付属ディレクトリが有れば削除する
-                        If strCheckUrl.LastIndexOf(clsEnv.Fields.DefaultIndex) = strCheckUrl.Length - clsEnv.Fields.DefaultIndex.Length Then
+                        If strCheckUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                             strCheckUrl = strCheckUrl.Substring(0, strCheckUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                         End If
-                        If strDispUrl.LastIndexOf(clsEnv.Fields.DefaultIndex) = strDispUrl.Length - clsEnv.Fields.DefaultIndex.Length Then
+                        If strDispUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                             strDispUrl = strDispUrl.Substring(0, strDispUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                         End If
                         ' Only the first matching name is removed, after DefaultIndex has already
@@ -215,18 +215,18 @@ Partial Public Class frmMain
                         Dim DefaultFiles() As String = {"index.html", "index.htm", "default.html", "default.htm"}
                         Dim intLoopIndex As Integer
                         For intLoopIndex = 0 To DefaultFiles.Length - 1
-                            If strCheckUrl.LastIndexOf(DefaultFiles(intLoopIndex)) = strCheckUrl.Length - DefaultFiles(intLoopIndex).Length Then
+                            If strCheckUrl.EndsWith(DefaultFiles(intLoopIndex)) Then
                                 strCheckUrl = strCheckUrl.Substring(0, strCheckUrl.Length - DefaultFiles(intLoopIndex).Length)
                                 Exit For
                             End If
                         Next
                         For intLoopIndex = 0 To DefaultFiles.Length - 1
-                            If strDispUrl.LastIndexOf(DefaultFiles(intLoopIndex)) = strDispUrl.Length - DefaultFiles(intLoopIndex).Length Then
+                            If strDispUrl.EndsWith(DefaultFiles(intLoopIndex)) Then
                                 strDispUrl = strDispUrl.Substring(0, strDispUrl.Length - DefaultFiles(intLoopIndex).Length)
                                 Exit For
                             End If
                         Next
-                        If strCheckUrl.LastIndexOf("/") = strCheckUrl.Length - 1 Then
+                        If strCheckUrl.EndsWith("/") Then
                             strCheckUrl = strCheckUrl.Substring(0, strCheckUrl.Length - 1)
                         End If
 
@@ -319,9 +319,9 @@ Partial Public Class frmMain
                                     ' is removed from its end, or added when it ends in "/". This
                                     ' lets a page listed as a folder match a result that names the
                                     ' index file, and the reverse.
-                                    If strTarget2.LastIndexOf(clsEnv.Fields.DefaultIndex) = strTarget2.Length - clsEnv.Fields.DefaultIndex.Length Then
+                                    If strTarget2.EndsWith(clsEnv.Fields.DefaultIndex) Then
                                         strTarget2 = strTarget2.Substring(0, strTarget2.Length - clsEnv.Fields.DefaultIndex.Length)
-                                    ElseIf strTarget2.LastIndexOf("/") = strTarget2.Length - 1 Then
+                                    ElseIf strTarget2.EndsWith("/") Then
                                         strTarget2 = strTarget2 + clsEnv.Fields.DefaultIndex
                                     End If
                                     If strUrlLine = strTarget Or strUrlLine = strTarget2 Then

@@ -76,11 +76,11 @@ Partial Public Class frmMain
                         'パス抽出
                         SiteUrl = SiteUrl.Substring(8)
                     End If
-                    If SiteUrl.LastIndexOf(clsEnv.Fields.DefaultIndex) = SiteUrl.Length - clsEnv.Fields.DefaultIndex.Length Then
+                    If SiteUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                         'パス抽出
                         SiteUrl = SiteUrl.Substring(0, SiteUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                     End If
-                    If UrlScbckpass.LastIndexOf(clsEnv.Fields.DefaultIndex) = UrlScbckpass.Length - clsEnv.Fields.DefaultIndex.Length Then
+                    If UrlScbckpass.EndsWith(clsEnv.Fields.DefaultIndex) Then
                         'パス抽出
                         UrlScbckpass = UrlScbckpass.Substring(0, UrlScbckpass.Length - clsEnv.Fields.DefaultIndex.Length)
                     End If
@@ -89,20 +89,20 @@ Partial Public Class frmMain
                     ' stripped, at most one per string.
                     Dim DefaultIndex() As String = New String() {"index.html", "index.htm", "default.html", "default.htm"}
                     For I52 = 0 To DefaultIndex.Length - 1
-                        If SiteUrl.LastIndexOf(DefaultIndex(I52)) = SiteUrl.Length - DefaultIndex(I52).Length Then
+                        If SiteUrl.EndsWith(DefaultIndex(I52)) Then
                             'パス抽出
                             SiteUrl = SiteUrl.Substring(0, SiteUrl.Length - DefaultIndex(I52).Length)
                             Exit For
                         End If
                     Next
                     For I54 = 0 To DefaultIndex.Length - 1
-                        If UrlScbckpass.LastIndexOf(DefaultIndex(I54)) = UrlScbckpass.Length - DefaultIndex(I54).Length Then
+                        If UrlScbckpass.EndsWith(DefaultIndex(I54)) Then
                             'パス抽出
                             UrlScbckpass = UrlScbckpass.Substring(0, UrlScbckpass.Length - DefaultIndex(I54).Length)
                             Exit For
                         End If
                     Next
-                    If SiteUrl.LastIndexOf("/") = SiteUrl.Length - 1 Then
+                    If SiteUrl.EndsWith("/") Then
                         '末尾の[/]を除去
                         SiteUrl = SiteUrl.Substring(0, SiteUrl.Length - 1)
                     End If
@@ -207,10 +207,10 @@ Partial Public Class frmMain
                                 ' match each other. A grid URL ending in DefaultIndex is also
                                 ' compared without it, and one ending in "/" is also compared with
                                 ' DefaultIndex appended.
-                                If TestUrlTgtAdd.LastIndexOf(clsEnv.Fields.DefaultIndex) = TestUrlTgtAdd.Length - clsEnv.Fields.DefaultIndex.Length Then
+                                If TestUrlTgtAdd.EndsWith(clsEnv.Fields.DefaultIndex) Then
                                     '末尾が規定文字列の場合、末尾文字列を除去
                                     TestUrlTgtAdd = TestUrlTgtAdd.Substring(0, TestUrlTgtAdd.Length - clsEnv.Fields.DefaultIndex.Length)
-                                ElseIf TestUrlTgtAdd.LastIndexOf("/") = TestUrlTgtAdd.Length - 1 Then
+                                ElseIf TestUrlTgtAdd.EndsWith("/") Then
                                     '末尾が「/」の場合、末尾文字列を追加
                                     TestUrlTgtAdd = TestUrlTgtAdd & clsEnv.Fields.DefaultIndex
                                 End If
@@ -349,31 +349,31 @@ Partial Public Class frmMain
                         'パス抽出
                         SiteUrl = SiteUrl.Substring(8)
                     End If
-                    If SiteUrl.LastIndexOf(clsEnv.Fields.DefaultIndex) = SiteUrl.Length - clsEnv.Fields.DefaultIndex.Length Then
+                    If SiteUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                         'パス抽出
                         SiteUrl = SiteUrl.Substring(0, SiteUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                     End If
-                    If UrlScbckpass.LastIndexOf(clsEnv.Fields.DefaultIndex) = UrlScbckpass.Length - clsEnv.Fields.DefaultIndex.Length Then
+                    If UrlScbckpass.EndsWith(clsEnv.Fields.DefaultIndex) Then
                         'パス抽出
                         UrlScbckpass = UrlScbckpass.Substring(0, UrlScbckpass.Length - clsEnv.Fields.DefaultIndex.Length)
                     End If
 
                     Dim DefaultIndex() As String = New String() {"index.html", "index.htm", "default.html", "default.htm"}
                     For I52 = 0 To DefaultIndex.Length - 1
-                        If SiteUrl.LastIndexOf(DefaultIndex(I52)) = SiteUrl.Length - DefaultIndex(I52).Length Then
+                        If SiteUrl.EndsWith(DefaultIndex(I52)) Then
                             'パス抽出
                             SiteUrl = SiteUrl.Substring(0, SiteUrl.Length - DefaultIndex(I52).Length)
                             Exit For
                         End If
                     Next
                     For I54 = 0 To DefaultIndex.Length - 1
-                        If UrlScbckpass.LastIndexOf(DefaultIndex(I54)) = UrlScbckpass.Length - DefaultIndex(I54).Length Then
+                        If UrlScbckpass.EndsWith(DefaultIndex(I54)) Then
                             'パス抽出
                             UrlScbckpass = UrlScbckpass.Substring(0, UrlScbckpass.Length - DefaultIndex(I54).Length)
                             Exit For
                         End If
                     Next
-                    If SiteUrl.LastIndexOf("/") = SiteUrl.Length - 1 Then
+                    If SiteUrl.EndsWith("/") Then
                         '末尾の[/]を除去
                         SiteUrl = SiteUrl.Substring(0, SiteUrl.Length - 1)
                     End If
@@ -455,10 +455,10 @@ Partial Public Class frmMain
                                 Dim TestUrlTgt As String = CStr(dgvNLink.Rows(I33).Cells("dgvNLink_Url").Value)
 
                                 Dim TestUrlTgtAdd As String = TestUrlTgt
-                                If TestUrlTgtAdd.LastIndexOf(clsEnv.Fields.DefaultIndex) = TestUrlTgtAdd.Length - clsEnv.Fields.DefaultIndex.Length Then
+                                If TestUrlTgtAdd.EndsWith(clsEnv.Fields.DefaultIndex) Then
                                     '末尾が規定文字列の場合、末尾文字列を除去
                                     TestUrlTgtAdd = TestUrlTgtAdd.Substring(0, TestUrlTgtAdd.Length - clsEnv.Fields.DefaultIndex.Length)
-                                ElseIf TestUrlTgtAdd.LastIndexOf("/") = TestUrlTgtAdd.Length - 1 Then
+                                ElseIf TestUrlTgtAdd.EndsWith("/") Then
                                     '末尾が「/」の場合、末尾文字列を追加
                                     TestUrlTgtAdd = TestUrlTgtAdd & clsEnv.Fields.DefaultIndex
                                 End If

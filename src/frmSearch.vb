@@ -258,7 +258,7 @@ Public Class frmSearch
                 End If
 
                 pUrl = tlbCmbUrl.Text
-                If pUrl.LastIndexOf(clsEnv.Fields.DefaultIndex) = pUrl.Length - clsEnv.Fields.DefaultIndex.Length Then
+                If pUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                     pUrl = pUrl.Substring(0, pUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                 End If
             End If
@@ -446,7 +446,7 @@ Public Class frmSearch
                 pUrl = tlbCmbUrl.Text
                 ' Drops a trailing DefaultIndex, so links to any page below the top URL pass the
                 ' prefix test.
-                If pUrl.LastIndexOf(clsEnv.Fields.DefaultIndex) = pUrl.Length - clsEnv.Fields.DefaultIndex.Length Then
+                If pUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                     pUrl = pUrl.Substring(0, pUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                 End If
             End If
@@ -615,7 +615,7 @@ Public Class frmSearch
                 End If
 
                 pUrl = tlbCmbUrl.Text
-                If pUrl.LastIndexOf(clsEnv.Fields.DefaultIndex) = pUrl.Length - clsEnv.Fields.DefaultIndex.Length Then
+                If pUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                     pUrl = pUrl.Substring(0, pUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                 End If
             End If
@@ -762,7 +762,7 @@ Public Class frmSearch
                 End If
 
                 pUrl = tlbCmbUrl.Text
-                If pUrl.LastIndexOf(clsEnv.Fields.DefaultIndex) = pUrl.Length - clsEnv.Fields.DefaultIndex.Length Then
+                If pUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                     pUrl = pUrl.Substring(0, pUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                 End If
             End If

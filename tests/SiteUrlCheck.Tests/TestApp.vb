@@ -64,7 +64,13 @@ Friend Module TestApp
                 Answers.Enqueue(b)
             Next
         End SyncLock
-        Main.BeginInvoke(New Action(Sub() item.PerformClick()))
+        Main.BeginInvoke(New Action(Sub()
+                                        If TypeOf item Is ToolStripSplitButton Then
+                                            CType(item, ToolStripSplitButton).PerformButtonClick()
+                                        Else
+                                            item.PerformClick()
+                                        End If
+                                    End Sub))
     End Sub
 
     Friend Sub ClearMessages()
@@ -78,7 +84,8 @@ Friend Module TestApp
         Do
             Thread.Sleep(300)
             Dim busy As Boolean = Ui(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal) _
-                                                  OrElse Not Main.tlbBtnGetUrl.Enabled)
+                                                  OrElse Not Main.tlbBtnGetUrl.Enabled _
+                                                  OrElse Application.OpenForms.OfType(Of frmSearch).Any(Function(f) Not f.tlbBtnGetRank.Enabled))
             SyncLock Answers
                 If Not busy AndAlso Answers.Count = 0 Then Exit Do
             End SyncLock

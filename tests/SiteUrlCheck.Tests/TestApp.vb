@@ -99,19 +99,20 @@ Friend Module TestApp
             If Not f.Modal OrElse Not f.Visible Then Continue For
             Dim txt As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Dim answer As Object
+            Dim btn As Button = Nothing
             SyncLock Answers
                 If Answers.Count = 0 Then Exit Sub
-                answer = Answers.Dequeue()
+                answer = Answers.Peek()
+                'a button answer waits until a dialog that has the button is on top
+                If Not TypeOf answer Is Action(Of Form) Then
+                    btn = FindButton(f, answer)
+                    If btn Is Nothing Then Exit Sub
+                End If
+                Answers.Dequeue()
                 If txt IsNot Nothing Then Messages.Add(CStr(txt.GetValue(f)))
             End SyncLock
-            If TypeOf answer Is Action(Of Form) Then
-                f.BeginInvoke(answer, f)
-                Exit Sub
-            End If
-            Dim btn As Button = FindButton(f, answer)
             If btn Is Nothing Then
-                Messages.Add("no button " & answer & " on " & f.Text)
-                f.Close()
+                f.BeginInvoke(answer, f)
             Else
                 btn.PerformClick()
             End If

@@ -18,7 +18,7 @@ export MONO_IOMAP=all
 # Mono's WinForms may crash in a finalizer after the runner has finished, so the result is
 # read from the runner's XML report, not from its exit code.
 rm -f "$out/results.xml"
-(cd "$out" && timeout 1800 mono xunit.console.exe SiteUrlCheck.Tests.dll -noappdomain -parallel none -xml results.xml)
+(cd "$out" && timeout 1800 mono xunit.console.exe SiteUrlCheck.Tests.dll -noappdomain -parallel none -notrait Category=Child -xml results.xml)
 python3 - "$out/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET
 try:

@@ -100,4 +100,27 @@ Public Class SeoTests
         Ui(Sub() srch.Close())
     End Sub
 
+    <Fact>
+    Public Sub SearchWindowCancelSkipsTheNextEngine()
+        TestApp.Start()
+        clsEnv.Fields.ProxyServer = "127.0.0.1:" & StubPort
+        clsEnv.Fields.SeoAccessSlp = 2
+        clsEnv.Fields.SeoAccessDlg = False
+        Click(Main.tlbBtnTool_Srch)
+        Dim srch As frmSearch = Ui(Function() Application.OpenForms.OfType(Of frmSearch).First())
+        Ui(Sub()
+               srch.tlbCmbUrl.Text = "http://site.test/"
+               srch.tlbCmbKey.Text = "page"
+           End Sub)
+        ClearMessages()
+        Press(srch.tlbBtnGetRank, "Yes")
+        Thread.Sleep(1000)
+        Click(srch.tlbBtnCancel, "Yes", "OK")
+        Assert.Contains(Messages, Function(m) m.Contains("中止しました"))
+        Dim column As Func(Of String, List(Of String)) = Function(c) Ui(Function() srch.dgvList.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(c).Value)).Where(Function(v) v <> "").ToList())
+        Assert.Contains("http://site.test/sub/page1.html", column("clmGoogle"))
+        Assert.Empty(column("clmYahoo"))
+        Ui(Sub() srch.Close())
+    End Sub
+
 End Class

@@ -59,18 +59,23 @@ Friend Module TestApp
     ''' <summary>Clicks item and leaves its dialogs to be answered: a string clicks the button of
     ''' that text, an Action(Of Form) is run on the dialog (after the tick, as a user's own steps).</summary>
     Friend Sub Press(ByVal item As ToolStripItem, ByVal ParamArray buttons As Object())
+        Press(Sub()
+                  If TypeOf item Is ToolStripSplitButton Then
+                      CType(item, ToolStripSplitButton).PerformButtonClick()
+                  Else
+                      item.PerformClick()
+                  End If
+              End Sub, buttons)
+    End Sub
+
+    ''' <summary>Runs act on the UI thread and leaves its dialogs to be answered.</summary>
+    Friend Sub Press(ByVal act As Action, ByVal ParamArray buttons As Object())
         SyncLock Answers
             For Each b As Object In buttons
                 Answers.Enqueue(b)
             Next
         End SyncLock
-        Main.BeginInvoke(New Action(Sub()
-                                        If TypeOf item Is ToolStripSplitButton Then
-                                            CType(item, ToolStripSplitButton).PerformButtonClick()
-                                        Else
-                                            item.PerformClick()
-                                        End If
-                                    End Sub))
+        Main.BeginInvoke(act)
     End Sub
 
     Friend Sub ClearMessages()

@@ -871,8 +871,6 @@ Public Class frmEnv
 
     Private Sub chkSeoAccessDlg_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSeoAccessDlg.CheckedChanged
         Try
-            clsEnv.Fields.SeoAccessDlg = chkSeoAccessDlg.Checked
-            clsEnv.serialize()
         Catch ex As Exception
             Call SystemError(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         End Try

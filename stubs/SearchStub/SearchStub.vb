@@ -5,10 +5,12 @@
 ' - indexes those sites (title, text, links; robots noindex pages stay out) and answers from the index:
 '   www.google.com/search (q, num, start), search.yahoo.co.jp/search (p, n, b), www.bing.com/search
 '   (q, first; 10 a page): "site:prefix" lists the indexed pages under prefix, other words list the pages
-'   whose text holds them, most occurrences first; result links in each engine's page form;
+'   whose text holds them, most occurrences first; result links in each engine's page form; a page
+'   asked for past the last result is the last page again, as the engines answer;
 ' - toolbarqueries.google.com/tbr?...&q=info:URL: PageRank over the indexed link graph, 0 to 10, as
 '   "Rank_1:1:n"; an unknown page gets an empty answer;
 ' - anything else: 404.
+' Each request is written to standard output as "GET url".
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Web
@@ -154,6 +156,7 @@ Module SearchStub
 
     Private Function ResultPage(ByVal hits As List(Of Page), ByVal start As Integer, ByVal count As Integer, ByVal form As String) As Byte()
         Dim sb As New StringBuilder("<html><head><meta http-equiv=""Content-Type"" content=""text/html; charset=utf-8""><title>results</title></head><body>" & vbLf)
+        If start >= hits.Count AndAlso hits.Count > 0 Then start = ((hits.Count - 1) \ count) * count
         For Each p As Page In hits.Skip(start).Take(count)
             sb.AppendLine(String.Format(form, HttpUtility.HtmlEncode(p.Url), HttpUtility.HtmlEncode(p.Title), p.Url.Replace(":", "%3A")))
         Next
@@ -168,6 +171,7 @@ Module SearchStub
                 Dim s As NetworkStream = client.GetStream()
                 Dim rd As New StreamReader(s, Encoding.ASCII)
                 Dim req() As String = rd.ReadLine().Split(" "c)
+                Console.WriteLine(req(0) & " " & req(1))
                 Dim host As String = ""
                 Dim line As String = rd.ReadLine()
                 Do While line <> ""

@@ -50,9 +50,13 @@ Public Class FileTests
         clsEnv.Fields.SitXmlFile = Fresh("sitemap.xml")
         clsEnv.Fields.RorXmlFile = Fresh("ror.xml")
         clsEnv.Fields.SitHtmFile = Fresh("sitemap.html")
-        Click(Main.tlbBtnFile_SiteXml, "Save", "OK")
-        Click(Main.tlbBtnFile_SiteRor, "Save", "OK")
-        Click(Main.tlbBtnFile_SiteHtm, "Save", "OK")
+        'a row that is not ○ is left out after a question, and No writes nothing
+        Ui(Sub() Main.dgvNLink.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("dgvNLink_Url").Value) = CrawlTests.Http & "euc.html").Cells("dgvNLink_Status").Value = "×")
+        Click(Main.tlbBtnFile_SiteHtm, "No")
+        Assert.False(File.Exists(Data & "sitemap.html"))
+        Click(Main.tlbBtnFile_SiteXml, "Yes", "Save", "OK")
+        Click(Main.tlbBtnFile_SiteRor, "Yes", "Save", "OK")
+        Click(Main.tlbBtnFile_SiteHtm, "Yes", "Save", "OK")
         Dim xml As String = File.ReadAllText(Data & "sitemap.xml")
         Assert.Contains("<loc>http://site.test/sub/page1.html</loc>" & vbLf & "  <priority>0.80</priority>", xml.Replace(vbCrLf, vbLf))
         Assert.Contains("<loc>http://site.test/</loc>" & vbLf & "  <priority>1.00</priority>", xml.Replace(vbCrLf, vbLf))
@@ -61,6 +65,7 @@ Public Class FileTests
         Dim htm As String = File.ReadAllText(Data & "sitemap.html", Encoding.GetEncoding("shift_jis"))
         Assert.Contains("<a href=""http://site.test/sjis.html"">日本語のページ</a>", Net.WebUtility.HtmlDecode(htm))
         Assert.Contains("sub/&nbsp;&nbsp;", htm)      'directory grouping
+        Assert.DoesNotContain("euc.html", htm & xml & File.ReadAllText(Data & "ror.xml"))
         Assert.Equal(Data & "sitemap.xml", clsEnv.Fields.SitXmlFile)
         Assert.Contains("sitemap.xml", File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "Env/Env.xml"))
     End Sub

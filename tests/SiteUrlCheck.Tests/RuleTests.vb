@@ -42,4 +42,86 @@ Public Class RuleTests
         Assert.Equal("url(../s.png)", clsUrlUtil.ReplaceUrl("url(http://a.test/s.png)", "http://a.test/", "../", New String() {"("}, New String() {}))
     End Sub
 
+    <Fact>
+    Public Sub ToolbarCheckSumOfTheQuery()
+        TestApp.Start()
+        'values from an independent implementation of the toolbar's hash (a tail of 10 bytes, and none)
+        Assert.Equal(1968652891L, CallMain("ToolbarCheckSum", Encoding.UTF8.GetBytes("info:http://site.test/")))
+        Assert.Equal(263082016L, CallMain("ToolbarCheckSum", Encoding.UTF8.GetBytes("info:http://site.test/sub/page1.html")))
+    End Sub
+
+    <Fact>
+    Public Sub ResultLinksFollowTheEnginesMark()
+        TestApp.Start()
+        Dim page As String = AppDomain.CurrentDomain.BaseDirectory & "Data/results.html"
+        Directory.CreateDirectory(Path.GetDirectoryName(page))
+        File.WriteAllText(page, "<html><body><!-- <h3 class=""r""><a href=""/url?q=http://comment.test/&sa=U"">c</a></h3> -->" & vbLf &
+                                "<a href=""/url?q=http://ad.test/&sa=U"">ad</a>" & vbLf &
+                                "<h3 class=""r""><a href=""/url?q=http://one.test/&amp;sa=U"">One <b>1</b></a></h3>" & vbLf &
+                                "<a href=""/url?q=http://two.test/&sa=U"">after a kept link</a>" & vbLf &
+                                "<h3 class=""r""><a href=""/other?q=http://three.test/"">another form</a></h3>" & vbLf &
+                                "<h3 class=""r""><a href=""/url?q=http://four.test/&amp;sa=U"">Four</a></h3>" & vbLf &
+                                "<div class=""sb_tlst""><h3><a href=""http://five.test/"">Five</a></h3></div></body></html>")
+        Dim getAllRank As Reflection.MethodInfo = GetType(frmSearch).GetMethod("GetAllRank", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim links As Func(Of String(), String, String()) = Function(words, mark) Ui(Function() CType(getAllRank.Invoke(New frmSearch(), {"file://" & page, words, mark}), String()))
+        Dim google As String() = links({"/url?q="}, "class=""r""")
+        Assert.Equal(2, google.Length)
+        Assert.Contains("one.test", google(0))
+        Assert.Contains("four.test", google(1))
+        Assert.Equal({"http://five.test/"}, links({}, "class=""sb_tlst"""))
+    End Sub
+
+    <Fact>
+    Public Sub SettingsFileRules()
+        TestApp.Start()
+        Dim envXml As String = AppDomain.CurrentDomain.BaseDirectory & "Env/Env.xml"
+        clsEnv.serialize()
+        Dim saved As String = File.ReadAllText(envXml)
+        Try
+            'a round trip keeps the values
+            clsEnv.Fields.UrlLevel = 7
+            clsEnv.Fields.ChkNoFil = {"a/", "b.html"}
+            clsEnv.serialize()
+            clsEnv.Fields = New clsEnv.clsEnvF
+            clsEnv.deserialize()
+            Assert.Equal(7, clsEnv.Fields.UrlLevel)
+            Assert.Equal({"a/", "b.html"}, clsEnv.Fields.ChkNoFil)
+            'the file of an older version is brought up to date
+            File.WriteAllText(envXml, File.ReadAllText(envXml).Replace("<VersionDate>" & clsEnv.VersionDateOrg, "<VersionDate>20080101000000"))
+            clsEnv.deserialize()
+            Assert.Contains("<VersionDate>" & clsEnv.VersionDateOrg, File.ReadAllText(envXml))
+            'a broken file leaves the values in place; a missing one is written from them
+            File.WriteAllText(envXml, "<clsEnvF><UrlLevel>")
+            clsEnv.deserialize()
+            Assert.Equal(7, clsEnv.Fields.UrlLevel)
+            File.Delete(envXml)
+            clsEnv.deserialize()
+            Assert.Contains("<UrlLevel>7</UrlLevel>", File.ReadAllText(envXml))
+        Finally
+            File.WriteAllText(envXml, saved)
+            clsEnv.deserialize()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WindowInfoRules()
+        Dim l, t, w, h As Integer
+        Dim st As FormWindowState
+        Dim wi As String() = Nothing
+        Dim info As New clsFormInfo
+        info.SaveFromSize("RuleForm", 10, 20, 300, 200, FormWindowState.Normal)
+        'a maximized window keeps the normal bounds read before
+        info = New clsFormInfo
+        info.ReadFromSize("RuleForm", l, t, w, h, st, wi)
+        info.SaveFromSize("RuleForm", 0, 0, 1280, 1000, FormWindowState.Maximized, {"5"})
+        Call New clsFormInfo().ReadFromSize("RuleForm", l, t, w, h, st, wi)
+        Assert.Equal({10, 20, 300, 200}, {l, t, w, h})
+        Assert.Equal(FormWindowState.Maximized, st)
+        Assert.Equal({"5"}, wi)
+        'a form never saved gets the defaults
+        Call New clsFormInfo().ReadFromSize("NoSuchForm", l, t, w, h, st, wi)
+        Assert.Equal({0, 0, 1024, 738}, {l, t, w, h})
+        Assert.Equal({""}, wi)
+    End Sub
+
 End Class

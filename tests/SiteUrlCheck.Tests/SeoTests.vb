@@ -31,6 +31,14 @@ Public Class SeoTests
            End Sub)
         Click(Main.mnuPopupGetRank)
         Assert.InRange(CInt(Cell("sjis.html", "PRank")), 0, 9)
+        'the ranks are kept with the list in a .suc file
+        clsEnv.Fields.LstSaveFile = AppDomain.CurrentDomain.BaseDirectory & "Data/rank.suc"
+        If File.Exists(clsEnv.Fields.LstSaveFile) Then File.Delete(clsEnv.Fields.LstSaveFile)
+        Click(Main.tlbBtnFile_Save, "Save", "OK")
+        Ui(Sub() Main.dgvNLink.Rows.Clear())
+        Click(Main.tlbBtnFile_Read, "Open", "OK")
+        Assert.Equal("10", Cell("", "PRank"))
+        Assert.Equal("-", Cell("hidden.html", "PRank"))
     End Sub
 
     <Fact>
@@ -120,6 +128,37 @@ Public Class SeoTests
         Dim column As Func(Of String, List(Of String)) = Function(c) Ui(Function() srch.dgvList.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(c).Value)).Where(Function(v) v <> "").ToList())
         Assert.Contains("http://site.test/sub/page1.html", column("clmGoogle"))
         Assert.Empty(column("clmYahoo"))
+        Ui(Sub() srch.Close())
+    End Sub
+
+    <Fact>
+    Public Sub ResultPagingStopsAtTheRowsOrARepeatedPage()
+        TestApp.Start()
+        clsEnv.Fields.ProxyServer = "127.0.0.1:" & StubPort
+        clsEnv.Fields.SeoAccessSlp = 0.1
+        clsEnv.Fields.SeoAccessDlg = False
+        Click(Main.tlbBtnTool_Srch)
+        Dim srch As frmSearch = Ui(Function() Application.OpenForms.OfType(Of frmSearch).First())
+        Ui(Sub()
+               srch.tlbCmbUrl.Text = "http://rank.test/"
+               srch.tlbCmbKey.Text = "rank"
+           End Sub)
+        Dim asked As Func(Of String, Integer) = Function(host)
+                                                    SyncLock StubRequests
+                                                        Return StubRequests.Where(Function(r) r.Contains(host)).Count
+                                                    End SyncLock
+                                                End Function
+        'Bing answers ten a page: the 12 hits take two pages, and the third, a repeat of the second, ends the run
+        Dim before As Integer = asked("www.bing.com")
+        Click(srch.tlbBtnGetRank_Msn, "Yes")
+        Assert.Equal(3, asked("www.bing.com") - before)
+        Dim column As List(Of String) = Ui(Function() srch.dgvList.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("clmMSN").Value)).ToList())
+        Assert.Equal(Enumerable.Range(1, 12).Reverse().Select(Function(i) "http://rank.test/p" & i & ".html"), column.Take(12))
+        Assert.All(column.Skip(12), Sub(v) Assert.Equal("", v))
+        'Google is asked for as many results as there are rows, at once
+        before = asked("www.google.com")
+        Click(srch.tlbBtnGetRank_Ggl, "Yes")
+        Assert.Equal(1, asked("www.google.com") - before)
         Ui(Sub() srch.Close())
     End Sub
 

@@ -10,6 +10,8 @@ Friend Module TestApp
 
     Friend Main As frmMain
     Friend StubPort As Integer
+    ''' <summary>The requests the stand-in has answered, as "GET url".</summary>
+    Friend ReadOnly StubRequests As New List(Of String)
     Private ReadOnly Answers As New Queue(Of Object)
     Friend ReadOnly Messages As New List(Of String)
     Private Answerer As System.Windows.Forms.Timer
@@ -20,10 +22,23 @@ Friend Module TestApp
         probe.Start()
         StubPort = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
         probe.Stop()
+        'rank.test: twelve pages holding "rank" 1 to 12 times, for the result paging
+        Directory.CreateDirectory("rank")
+        For i As Integer = 1 To 12
+            File.WriteAllText("rank/p" & i & ".html", "<html><head><title>P" & i & "</title></head><body>" & String.Join(" ", Enumerable.Repeat("rank", i)) & "</body></html>")
+        Next
         Dim stub As Process = Process.Start(New ProcessStartInfo("mono", "../../../../../stubs/SearchStub/bin/Debug/net48/SearchStub.exe " & _
-                                            StubPort & " site.test=../../../../site") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        stub.StandardOutput.ReadLine()
+                                            StubPort & " site.test=../../../../site rank.test=rank") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() stub.Kill()
+        Dim listening As New ManualResetEvent(False)
+        AddHandler stub.OutputDataReceived, Sub(s, e)
+                                                SyncLock StubRequests
+                                                    StubRequests.Add(e.Data)
+                                                End SyncLock
+                                                listening.Set()
+                                            End Sub
+        stub.BeginOutputReadLine()
+        listening.WaitOne(30000)
 
         Dim shown As New ManualResetEvent(False)
         Dim t As New Thread(Sub()

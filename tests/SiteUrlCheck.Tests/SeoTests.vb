@@ -79,18 +79,29 @@ Public Class SeoTests
         Assert.Contains(Messages, Function(m) m.Contains("INDEX取得する内部リンクがありません"))
     End Sub
 
-    <Fact>
-    Public Sub KeywordRanksInTheSearchWindow()
+    ''' <summary>Opens 検索順位取得 with a site and keyword typed in; the stand-in is asked every
+    ''' seconds.</summary>
+    Private Shared Function OpenSearch(ByVal url As String, ByVal key As String, ByVal seconds As Double) As frmSearch
         TestApp.Start()
         clsEnv.Fields.ProxyServer = "127.0.0.1:" & StubPort
-        clsEnv.Fields.SeoAccessSlp = 0.1
+        clsEnv.Fields.SeoAccessSlp = seconds
         clsEnv.Fields.SeoAccessDlg = False
         Click(Main.tlbBtnTool_Srch)
         Dim srch As frmSearch = Ui(Function() Application.OpenForms.OfType(Of frmSearch).First())
         Ui(Sub()
-               srch.tlbCmbUrl.Text = "http://site.test/sub/"
-               srch.tlbCmbKey.Text = "page"
+               srch.tlbCmbUrl.Text = url
+               srch.tlbCmbKey.Text = key
            End Sub)
+        Return srch
+    End Function
+
+    Private Shared Function Column(ByVal srch As frmSearch, ByVal col As String) As List(Of String)
+        Return Ui(Function() srch.dgvList.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(col).Value)).ToList())
+    End Function
+
+    <Fact>
+    Public Sub KeywordRanksInTheSearchWindow()
+        Dim srch As frmSearch = OpenSearch("http://site.test/sub/", "page", 0.1)
         For Each item As ToolStripItem In New ToolStripItem() {srch.tlbBtnGetRank_Ggl, srch.tlbBtnGetRank_Yah, srch.tlbBtnGetRank_Msn}
             Click(item, "Yes")
         Next
@@ -103,46 +114,27 @@ Public Class SeoTests
         Next
         'Google and Yahoo together
         Click(srch.tlbBtnGetRank, "Yes")
-        Assert.Contains("http://site.test/sub/page1.html", Ui(Function() srch.dgvList.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("clmYahoo").Value)).ToList()))
+        Assert.Contains("http://site.test/sub/page1.html", Column(srch, "clmYahoo"))
         Assert.Equal("", Ui(Function() CStr(srch.dgvList.Rows(0).Cells("clmMSN").Value)))
         Ui(Sub() srch.Close())
     End Sub
 
     <Fact>
     Public Sub SearchWindowCancelSkipsTheNextEngine()
-        TestApp.Start()
-        clsEnv.Fields.ProxyServer = "127.0.0.1:" & StubPort
-        clsEnv.Fields.SeoAccessSlp = 2
-        clsEnv.Fields.SeoAccessDlg = False
-        Click(Main.tlbBtnTool_Srch)
-        Dim srch As frmSearch = Ui(Function() Application.OpenForms.OfType(Of frmSearch).First())
-        Ui(Sub()
-               srch.tlbCmbUrl.Text = "http://site.test/"
-               srch.tlbCmbKey.Text = "page"
-           End Sub)
+        Dim srch As frmSearch = OpenSearch("http://site.test/", "page", 2)
         ClearMessages()
         Press(srch.tlbBtnGetRank, "Yes")
         Thread.Sleep(1000)
         Click(srch.tlbBtnCancel, "Yes", "OK")
         Assert.Contains(Messages, Function(m) m.Contains("中止しました"))
-        Dim column As Func(Of String, List(Of String)) = Function(c) Ui(Function() srch.dgvList.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(c).Value)).Where(Function(v) v <> "").ToList())
-        Assert.Contains("http://site.test/sub/page1.html", column("clmGoogle"))
-        Assert.Empty(column("clmYahoo"))
+        Assert.Contains("http://site.test/sub/page1.html", Column(srch, "clmGoogle"))
+        Assert.All(Column(srch, "clmYahoo"), Sub(v) Assert.Equal("", v))
         Ui(Sub() srch.Close())
     End Sub
 
     <Fact>
     Public Sub ResultPagingStopsAtTheRowsOrARepeatedPage()
-        TestApp.Start()
-        clsEnv.Fields.ProxyServer = "127.0.0.1:" & StubPort
-        clsEnv.Fields.SeoAccessSlp = 0.1
-        clsEnv.Fields.SeoAccessDlg = False
-        Click(Main.tlbBtnTool_Srch)
-        Dim srch As frmSearch = Ui(Function() Application.OpenForms.OfType(Of frmSearch).First())
-        Ui(Sub()
-               srch.tlbCmbUrl.Text = "http://rank.test/"
-               srch.tlbCmbKey.Text = "rank"
-           End Sub)
+        Dim srch As frmSearch = OpenSearch("http://rank.test/", "rank", 0.1)
         Dim asked As Func(Of String, Integer) = Function(host)
                                                     SyncLock StubRequests
                                                         Return StubRequests.Where(Function(r) r.Contains(host)).Count
@@ -152,9 +144,9 @@ Public Class SeoTests
         Dim before As Integer = asked("www.bing.com")
         Click(srch.tlbBtnGetRank_Msn, "Yes")
         Assert.Equal(3, asked("www.bing.com") - before)
-        Dim column As List(Of String) = Ui(Function() srch.dgvList.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("clmMSN").Value)).ToList())
-        Assert.Equal(Enumerable.Range(1, 12).Reverse().Select(Function(i) "http://rank.test/p" & i & ".html"), column.Take(12))
-        Assert.All(column.Skip(12), Sub(v) Assert.Equal("", v))
+        Dim msn As List(Of String) = Column(srch, "clmMSN")
+        Assert.Equal(Enumerable.Range(1, 12).Reverse().Select(Function(i) "http://rank.test/p" & i & ".html"), msn.Take(12))
+        Assert.All(msn.Skip(12), Sub(v) Assert.Equal("", v))
         'Google is asked for as many results as there are rows, at once
         before = asked("www.google.com")
         Click(srch.tlbBtnGetRank_Ggl, "Yes")

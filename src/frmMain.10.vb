@@ -27,7 +27,7 @@ Partial Public Class frmMain
             If objURL.Host <> "" Then
                 Dim idx1 As Integer = strDIR.IndexOf(objURL.Host)
                 If idx1 >= 0 Then
-                    strTLD = strURL.Substring(0, idx1 + objURL.Host.Length + 1)
+                    strTLD = strURL.Substring(0, idx1 + objURL.Authority.Length + 1)
                 End If
             End If
             Dim iscg As Boolean = IsCgi(strURL, cgExt, cgQst)

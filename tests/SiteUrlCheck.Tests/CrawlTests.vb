@@ -59,6 +59,14 @@ Public Class CrawlTests
     End Sub
 
     <Fact>
+    Public Sub RootRelativeLinkOnHostWithPort()
+        Const withPort As String = "http://site.test:8080/"
+        Crawl(withPort)
+        Assert.Equal("○", GridCell(Main.dgvNLink, withPort & "sub/page1.html", "Status"))    'holds href="/hidden.html"
+        Assert.Contains(withPort & "hidden.html", GridUrls(Main.dgvNLink))
+    End Sub
+
+    <Fact>
     Public Sub EmptyUrlStartsNothing()
         TestApp.Start()
         ClearMessages()

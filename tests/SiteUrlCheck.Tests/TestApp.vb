@@ -4,7 +4,7 @@ Imports System.Reflection
 ''' Runs the program's main window on a UI thread of its own, as the program starts it, and
 ''' answers its modal dialogs the way a user does (a WinForms timer clicks the named button).
 ''' Also starts the search-engine and web-site stand-in (stubs/SearchStub) serving tests/site as
-''' http://site.test/, reached through the ProxyServer setting.
+''' http://site.test/ (and http://site.test:8080/), reached through the ProxyServer setting.
 ''' </summary>
 Friend Module TestApp
 
@@ -28,7 +28,7 @@ Friend Module TestApp
             File.WriteAllText("rank/p" & i & ".html", "<html><head><title>P" & i & "</title></head><body>" & String.Join(" ", Enumerable.Repeat("rank", i)) & "</body></html>")
         Next
         Dim stub As Process = Process.Start(New ProcessStartInfo("mono", "../../../../../stubs/SearchStub/bin/Debug/net48/SearchStub.exe " & _
-                                            StubPort & " site.test=../../../../site rank.test=rank") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                                            StubPort & " site.test=../../../../site site.test:8080=../../../../site rank.test=rank") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() stub.Kill()
         Dim listening As New ManualResetEvent(False)
         AddHandler stub.OutputDataReceived, Sub(s, e)

@@ -269,6 +269,12 @@ Public Class clsEnv
             wMsg = "環境設定ファイル(" & Env_FullPath & ")の読み込みに失敗しました。"
             WriteTraceLog("Deserialize Error:" & wMsg, Nothing)
             WriteTraceLog("Deserialize Error:" & ex.Message, Nothing)
+            ' The next serialize writes the values in use over the file, so the unreadable file
+            ' is kept beside it as Env.xml.bak.
+            Try
+                File.Copy(Env_FullPath, Env_FullPath & ".bak", True)
+            Catch ex2 As Exception
+            End Try
         End Try
 
 

@@ -40,7 +40,7 @@ Public Class clsFormInfo
         Dim Env_FullPath As String = Env_CurrentPath & "Env\FormInfo_" & System.Reflection.Assembly.GetEntryAssembly().GetName().Name & "_" & FormName & ".xml"
 
         Try
-            If System.IO.Directory.Exists(FLD_SETTINGS) = False Then
+            If System.IO.Directory.Exists(Env_CurrentPath & FLD_SETTINGS) = False Then
                 System.IO.Directory.CreateDirectory(Env_CurrentPath & FLD_SETTINGS)
             End If
             Dim objStreamWriter As New System.IO.StreamWriter(Env_FullPath, False, System.Text.Encoding.Default)

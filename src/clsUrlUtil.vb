@@ -23,7 +23,7 @@ Friend Class clsUrlUtil
         rque1 = ui.Query()
         rque2 = QueryToLocal(rque1)
         If rque1 <> rque2 Then
-            rel_fil = Replace(rel_fil, rque1, rque2)
+            rel_fil = Replace(rel_fil, Web.HttpUtility.UrlDecode(rque1), rque2)
         End If
         fpath = savDir & "\" & rel_fil
         fpath = Replace(fpath, "/", "\")
@@ -71,7 +71,7 @@ Friend Class clsUrlUtil
             fdir = IO.Path.GetDirectoryName(fpath)
             di = New IO.DirectoryInfo(fdir)
             'URLディレクトリへの相対指定文字列を作成
-            Do Until savDir = di.FullName
+            Do Until String.Compare(savDir.TrimEnd("\"c, "/"c), di.FullName.TrimEnd("\"c, "/"c), True) = 0
                 shdir &= "../"
                 di = di.Parent
             Loop
@@ -243,7 +243,8 @@ Friend Class clsUrlUtil
         url = Replace(url, ">", "_")
         url = Replace(url, """", "_")
         url = Replace(url, "|", "_")
-        If url.Length > 32 Then url = url.Substring(0, 32) & "..."
+        ' A long query is cut to 32 characters; a hash of the whole keeps such queries apart.
+        If url.Length > 32 Then url = url.Substring(0, 32) & "..." & BitConverter.ToString(System.Security.Cryptography.MD5.Create().ComputeHash(Encoding.UTF8.GetBytes(url)), 0, 4).Replace("-", "")
         Return url
     End Function
 

@@ -48,7 +48,7 @@ Public Class clsWebMultiThread
     '---------------------------------------------------------------------------
     Public Sub Init(ByVal dir As String, Optional ByVal cook As Boolean = False)
         Try
-            SyncLock WMultiVal
+            SyncLock WMultiLock
                 Dim sCBase As String = AppDomain.CurrentDomain.BaseDirectory
                 ' Relative paths resolve against the application folder from here on.
                 Directory.SetCurrentDirectory(sCBase)
@@ -77,7 +77,7 @@ Public Class clsWebMultiThread
     Public Sub SetContentType(ByVal cnTyp() As String, ByVal cnCgi As Boolean, ByVal cgiExt() As String, ByVal jdgQst As Boolean)
 
         Try
-            SyncLock WMultiVal
+            SyncLock WMultiLock
                 ChkCnTyp = cnTyp
                 ChkCnTypCgi = cnCgi
                 JdgCgiExt = cgiExt
@@ -97,7 +97,7 @@ Public Class clsWebMultiThread
     '---------------------------------------------------------------------------
     Public Sub AddUrls(ByVal urls() As String)
         Try
-            SyncLock WMultiVal
+            SyncLock WMultiLock
                 ' wei is the current entry count, so new entries go at wei onward. With 3 existing
                 ' entries and 2 URLs, the upper bound becomes 4 and indexes 3 and 4 are filled. An
                 ' empty urls array leaves the size unchanged.
@@ -244,7 +244,7 @@ Public Class clsWebMultiThread
 
                     If WMultiCan = True Then Exit Do
                     Dim i As Integer
-                    SyncLock WMultiVal
+                    SyncLock WMultiLock
                         ' Advance MinEnd over the unbroken run of closed entries (ztm > 0). An
                         ' unclosed entry stops the scan, so later entries that are already closed
                         ' are counted only once every entry before them has closed.
@@ -463,15 +463,16 @@ toNext:
                     Case Else
                         ctp = ""
                         Try
-                            Dim bmp As New Bitmap(url)
-                            Dim encs() As ImageCodecInfo
-                            encs = ImageCodecInfo.GetImageDecoders
-                            For Each enc As ImageCodecInfo In encs
-                                If enc.FormatID = bmp.RawFormat.Guid Then
-                                    ctp = enc.MimeType
-                                    Exit For
-                                End If
-                            Next
+                            Using bmp As New Bitmap(reqUri.LocalPath)
+                                Dim encs() As ImageCodecInfo
+                                encs = ImageCodecInfo.GetImageDecoders
+                                For Each enc As ImageCodecInfo In encs
+                                    If enc.FormatID = bmp.RawFormat.Guid Then
+                                        ctp = enc.MimeType
+                                        Exit For
+                                    End If
+                                Next
+                            End Using
                         Catch Er As Exception
                         End Try
                 End Select
@@ -673,13 +674,17 @@ toNext:
             If ite = False Then medi = New Byte(-1) {}
 
             Try
-                WMultiVal(WbmIdx).uch = rfLin
-                WMultiVal(WbmIdx).res = rspUrl
-                WMultiVal(WbmIdx).ctp = ctp
-                WMultiVal(WbmIdx).dat = medi
-                ' etm is written last, so once it is non-zero the other result fields are already
-                ' set. A successful entry stays open until Success or Abort closes it.
-                WMultiVal(WbmIdx).etm = Now.Ticks
+                ' Written under the lock, so that AddUrls, which copies the array to a larger
+                ' one, cannot lose them.
+                SyncLock WMultiLock
+                    WMultiVal(WbmIdx).uch = rfLin
+                    WMultiVal(WbmIdx).res = rspUrl
+                    WMultiVal(WbmIdx).ctp = ctp
+                    WMultiVal(WbmIdx).dat = medi
+                    ' etm is written last, so once it is non-zero the other result fields are
+                    ' already set. A successful entry stays open until Success or Abort closes it.
+                    WMultiVal(WbmIdx).etm = Now.Ticks
+                End SyncLock
             Catch aex As Exception
             End Try
 
@@ -689,11 +694,13 @@ toNext:
             Try
                 ' An exception already recorded, such as the abort or timeout message, is kept. A
                 ' failed entry is closed at once.
-                If WMultiVal(WbmIdx).exc Is Nothing Then
-                    WMultiVal(WbmIdx).exc = exs
-                End If
-                WMultiVal(WbmIdx).etm = Now.Ticks
-                WMultiVal(WbmIdx).ztm = Now.Ticks
+                SyncLock WMultiLock
+                    If WMultiVal(WbmIdx).exc Is Nothing Then
+                        WMultiVal(WbmIdx).exc = exs
+                    End If
+                    WMultiVal(WbmIdx).etm = Now.Ticks
+                    WMultiVal(WbmIdx).ztm = Now.Ticks
+                End SyncLock
             Catch Ea As Exception
             End Try
         Finally

@@ -24,6 +24,11 @@ Public Class clsWebMultiVal
     ''' Shared by all threads; starts empty rather than Nothing.
     ''' </summary>
     Public Shared WMultiVal() As WEBMULTI = {}
+    ''' <summary>
+    ''' Guards WMultiVal. AddUrls and Init replace the array itself, so the array cannot be its own
+    ''' lock.
+    ''' </summary>
+    Public Shared ReadOnly WMultiLock As New Object
     Public Shared WMultiCan As Boolean = False
     Public Shared WMultiEnd As Boolean = False
     Public Shared UrlTopDir As String = ""

@@ -76,7 +76,7 @@ Public Class frmEnv
             '拡張子とContent-Typeの対応@
             dgvExtConTyp1.Rows.Clear()
             ' Reference table for the user only. Its cells are never read back or saved.
-            dgvExtConTyp1.Rows.Add(6)
+            dgvExtConTyp1.Rows.Add(4)
             dgvExtConTyp1.Rows(0).Cells(0).Value = "htm"
             ' The second column is the part of the Content-Type text that an entry must contain,
             ' e.g. an .htm file served as text/html matches "html".

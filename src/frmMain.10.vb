@@ -259,8 +259,11 @@ RE_JUDG:
                             ReDim Preserve strHIMAV(UBound(strHIMAV) + 1)
                             strHIMAV(UBound(strHIMAV)) = ""
                         End If
-                    Else
+                    ElseIf idx2 >= 0 Then
                         startIDX = idx1
+                    Else
+                        ' A '<' with no '>' after it starts no tag; the scan goes on after it.
+                        startIDX = idx1 + 1
                     End If
                 Else
                     If textLink = "" Then
@@ -407,7 +410,7 @@ RE_JUDG:
                     If objURL.Scheme = "file" Then
                         ' Only paths without "//", a drive letter or "://" are resolved against
                         ' the page's directory.
-                        If stAR(0).Substring(0, 2) <> "//" And stAR(0).Substring(1, 1) <> ":" And stAR(0).IndexOf("://") < 0 Then
+                        If Not stAR(0).StartsWith("//") And Mid(stAR(0), 2, 1) <> ":" And stAR(0).IndexOf("://") < 0 Then
                             If stAR(0).Substring(0, 1) = "/" Then
                                 stAR(0) = stAR(0).Substring(1)
                             End If

@@ -34,7 +34,7 @@ Partial Public Class frmMain
             If u.Scheme = "file" Then
                 ' For file addresses the result is a decoded local path, not a URI. A trailing "/"
                 ' is added only when that path is an existing directory.
-                url = System.Web.HttpUtility.UrlDecode(u.AbsolutePath)
+                url = System.Uri.UnescapeDataString(u.AbsolutePath)
                 url = url.Replace("//", "/")
                 lastChr = url.Substring(url.Length - 1, 1)
                 If lastChr <> "/" And lastChr <> "\" Then

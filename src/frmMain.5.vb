@@ -308,10 +308,10 @@ Partial Public Class frmMain
                         Dim tPriority As Double = 0.8 ^ Val(tSort)
 
                         tWst.WriteLine("<url>")
-                        tWst.WriteLine("  <loc>" & tUrl & "</loc>")
+                        tWst.WriteLine("  <loc>" & System.Net.WebUtility.HtmlEncode(tUrl) & "</loc>")
                         tWst.WriteLine("  <priority>" & tPriority.ToString("0.00") & "</priority>")
                         tWst.WriteLine("  <lastmod>" & Now.ToString("yyyy-MM-dd") & "T" & _
-                                                           Now.ToString("HH:mm:ss") & "+00:00</lastmod>")
+                                                           Now.ToString("HH:mm:sszzz") & "</lastmod>")
                         tWst.WriteLine("  <changefreq>daily</changefreq>")
                         tWst.WriteLine("</url>")
 
@@ -406,7 +406,7 @@ Partial Public Class frmMain
                 Try
                     ProgressStart(tlbBtnFile)
 
-                    Dim tSiteUrl As String = TopPageUrl
+                    Dim tSiteUrl As String = System.Net.WebUtility.HtmlEncode(TopPageUrl)
 
                     tWst = New StreamWriter(dlgSaveFile.FileName, False)
                     tWst.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
@@ -435,8 +435,8 @@ Partial Public Class frmMain
 
                         ' ROR-RessourceOf
                         tWst.WriteLine("<item>")
-                        tWst.WriteLine("     <link>" & tUrl & "</link>")
-                        tWst.WriteLine("     <title>" & tUrl & "</title>")
+                        tWst.WriteLine("     <link>" & System.Net.WebUtility.HtmlEncode(tUrl) & "</link>")
+                        tWst.WriteLine("     <title>" & System.Net.WebUtility.HtmlEncode(tUrl) & "</title>")
                         tWst.WriteLine("     <ror:updatePeriod>daily</ror:updatePeriod>")
                         tWst.WriteLine("     <ror:sortOrder>" & tSort & "</ror:sortOrder>")
                         ' ror:resourceOf names the same "sitemap" as ror:about in the first item,

@@ -299,7 +299,9 @@ Partial Public Class frmMain
                                 Next
                             End If
                             For intLoop2 = 0 To dtUrl.Rows.Count - 1
-                                strUrlLine = System.Web.HttpUtility.UrlDecode(CStr(dtUrl.Rows(intLoop2).Item("Url")))
+                                ' The q value is cut at the first "&" before it is decoded, so an
+                                ' escaped "&" in the page's own query stays part of it.
+                                strUrlLine = CStr(dtUrl.Rows(intLoop2).Item("Url"))
                                 startPos = strUrlLine.IndexOf("/url?q=")
                                 If startPos >= 0 Then
                                     endPos = strUrlLine.IndexOf("&")
@@ -307,6 +309,7 @@ Partial Public Class frmMain
                                         strUrlLine = strUrlLine.Substring(startPos + 7, endPos - (startPos + 7))
                                     End If
                                 End If
+                                strUrlLine = System.Web.HttpUtility.UrlDecode(strUrlLine)
                                 ' strLoop2 keeps the last link on this page that starts with
                                 ' strDispUrl, as the page's marker for the stop test below.
                                 If strUrlLine.IndexOf(strDispUrl) = 0 Then

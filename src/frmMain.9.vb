@@ -442,9 +442,8 @@ CBO_FIN:
             '   画面更新
             Application.DoEvents()
 
-            ' An error during the local-path conversion is swallowed here. It therefore neither
-            ' sets CancelFlag nor reports through SystemError, and ProgressEnd still shows the
-            ' success message.
+            ' An error during the local-path conversion is reported and ends the run as cancelled,
+            ' as in the outer handler.
             Try
                 '   常駐保存チェック
                 If CancelFlag = False Then
@@ -524,6 +523,8 @@ CBO_FIN:
                     End If         '   If clsWebMultiVal.WebSaveFolder <> "" Then
                 End If             '   If CancelFlag = False Then
             Catch ex As Exception
+                SystemError(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
+                CancelFlag = True
             End Try
 
         Catch ex As Exception

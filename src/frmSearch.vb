@@ -1356,7 +1356,8 @@ Public Class frmSearch
 
                 Dim tag_ed As Integer = html_src2.IndexOf(">", ctgk)
                 ' When the '>' found lies before this '<', as with a stray '>' in text, ctgk moves
-                ' to the '<'. The next pass then looks for the '>' after it.
+                ' to the '<'. The next pass then looks for the '>' after it. A '<' with no '>' after
+                ' it starts no tag, and ctgk moves past it.
                 If tag_ed >= 0 And tag_ed > tag_st Then
                     Dim tag As String
                     tag = html_src2.Substring(tag_st + 1, tag_ed - tag_st - 1)
@@ -1388,8 +1389,10 @@ Public Class frmSearch
                         ReDim Preserve tabs(UBound(tabs) + 1)
                         tabs(UBound(tabs)) = ""
                     End If
-                Else
+                ElseIf tag_ed >= 0 Then
                     ctgk = tag_st
+                Else
+                    ctgk = tag_st + 1
                 End If
 
                 Windows.Forms.Application.DoEvents()

@@ -1,11 +1,13 @@
 ' Stand-in for the search engines and Google's toolbar PageRank service, which cannot be had here.
 ' A small HTTP proxy on 127.0.0.1 (the program reaches it through its own ProxyServer setting):
 '   mono SearchStub.exe PORT host=folder [host=folder ...]
-' - serves each test site folder under its host name (http://host/...);
+' - serves each test site folder under its host name (http://host/...); a file named with a query
+'   ("q.html?a=1&b=2") answers that query;
 ' - indexes those sites (title, text, links; robots noindex pages stay out) and answers from the index:
 '   www.google.com/search (q, num, start), search.yahoo.co.jp/search (p, n, b), www.bing.com/search
 '   (q, first; 10 a page): "site:prefix" lists the indexed pages under prefix, other words list the pages
-'   whose text holds them, most occurrences first; result links in each engine's page form; a page
+'   whose text holds them, most occurrences first; result links in each engine's page form (Google's
+'   /url?q= escapes the target's query characters); a page
 '   asked for past the last result is the last page again, as the engines answer;
 ' - toolbarqueries.google.com/tbr?...&q=info:URL: PageRank over the indexed link graph, 0 to 10, as
 '   "Rank_1:1:n"; an unknown page gets an empty answer;
@@ -122,7 +124,7 @@ Module SearchStub
         Select Case u.Host.ToLower() & u.AbsolutePath
             Case "www.google.com/search"
                 Return ResultPage(Search(qs("q")), Val(qs("start")), If(qs("num") Is Nothing, 10, Val(qs("num"))), _
-                                  "<h3 class=""r""><a href=""/url?q={0}&amp;sa=U"">{1}</a></h3>")
+                                  "<h3 class=""r""><a href=""/url?q={3}&amp;sa=U"">{1}</a></h3>")
             Case "search.yahoo.co.jp/search"
                 Return ResultPage(Search(qs("p")), Math.Max(Val(qs("b")) - 1, 0), If(qs("n") Is Nothing, 10, Val(qs("n"))), _
                                   "<div class=""hd""><h3><a href=""http://wrs.search.yahoo.co.jp/_ylt=A/**{2}"" onmousedown=""return lswap(this)"">{1}</a></h3></div>")
@@ -143,8 +145,10 @@ Module SearchStub
         If Not Sites.ContainsKey(u.Authority) Then Return Nothing
         Dim f As String = Sites(u.Authority) & HttpUtility.UrlDecode(u.AbsolutePath)
         If f.EndsWith("/") Then f &= "index.html"
+        Dim ext As String = Path.GetExtension(f).ToLower()
+        If File.Exists(f & HttpUtility.UrlDecode(u.Query)) Then f &= HttpUtility.UrlDecode(u.Query)
         If Not File.Exists(f) Then Return Nothing
-        Select Case Path.GetExtension(f).ToLower()
+        Select Case ext
             Case ".html", ".htm" : contentType = "text/html"
             Case ".css" : contentType = "text/css"
             Case ".js" : contentType = "application/x-javascript"
@@ -158,7 +162,8 @@ Module SearchStub
         Dim sb As New StringBuilder("<html><head><meta http-equiv=""Content-Type"" content=""text/html; charset=utf-8""><title>results</title></head><body>" & vbLf)
         If start >= hits.Count AndAlso hits.Count > 0 Then start = ((hits.Count - 1) \ count) * count
         For Each p As Page In hits.Skip(start).Take(count)
-            sb.AppendLine(String.Format(form, HttpUtility.HtmlEncode(p.Url), HttpUtility.HtmlEncode(p.Title), p.Url.Replace(":", "%3A")))
+            sb.AppendLine(String.Format(form, HttpUtility.HtmlEncode(p.Url), HttpUtility.HtmlEncode(p.Title), p.Url.Replace(":", "%3A"), _
+                                    p.Url.Replace("%", "%25").Replace("?", "%3F").Replace("=", "%3D").Replace("&", "%26")))
         Next
         sb.Append("</body></html>")
         Return Encoding.UTF8.GetBytes(sb.ToString())

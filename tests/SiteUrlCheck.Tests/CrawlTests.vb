@@ -67,6 +67,19 @@ Public Class CrawlTests
     End Sub
 
     <Fact>
+    Public Sub LocalPageWithOneLetterLinkAndUnclosedTag()
+        Dim folder As String = AppDomain.CurrentDomain.BaseDirectory & "cut/"
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(folder & "index.html", "<html><head><title>Cut top</title></head><body><a href=""b"">B</a> <a href=""cut.html"">Cut</a></body></html>")
+        File.WriteAllText(folder & "b", "<html><head><title>B</title></head><body>b</body></html>")
+        File.WriteAllText(folder & "cut.html", "<html><head><title>Cut</title></head><body><a href=""b"">B</a> 1 < 2 and the page ends")
+        Crawl("file://" & folder)
+        Assert.Equal("○", GridCell(Main.dgvNLink, folder & "b", "Status"))
+        Assert.Equal("Cut", GridCell(Main.dgvNLink, folder & "cut.html", "Title"))
+        Assert.Empty(GridUrls(Main.dgvErr))
+    End Sub
+
+    <Fact>
     Public Sub EmptyUrlStartsNothing()
         TestApp.Start()
         ClearMessages()

@@ -68,6 +68,14 @@ Public Class FileTests
         Assert.DoesNotContain("euc.html", htm & xml & File.ReadAllText(Data & "ror.xml"))
         Assert.Equal(Data & "sitemap.xml", clsEnv.Fields.SitXmlFile)
         Assert.Contains("sitemap.xml", File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "Env/Env.xml"))
+        'a page address with a query is escaped in both XML files
+        CrawlTests.Crawl("http://rank.test/q.html?a=1&b=2")
+        Fresh("sitemap.xml")
+        Fresh("ror.xml")
+        Click(Main.tlbBtnFile_SiteXml, "Save", "OK")
+        Click(Main.tlbBtnFile_SiteRor, "Save", "OK")
+        Assert.Equal("http://rank.test/q.html?a=1&b=2", System.Xml.Linq.XDocument.Load(Data & "sitemap.xml").Descendants().First(Function(x) x.Name.LocalName = "loc").Value)
+        Assert.Equal("http://rank.test/q.html?a=1&b=2", System.Xml.Linq.XDocument.Load(Data & "ror.xml").Descendants("item").Last().Element("link").Value)
     End Sub
 
     <Fact>

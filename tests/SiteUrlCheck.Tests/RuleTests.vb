@@ -40,6 +40,16 @@ Public Class RuleTests
         Dim res As String = Encoding.ASCII.GetString(clsUrlUtil.ChgLocalUrl("http://a.test/x/p.html", "http://a.test/", save, "index.html", html, "text/html", Nothing))
         Assert.Equal("<a href=""../../a.test/x/y.html"">y</a> <a href=""http://b.test/z.html"">z</a> http://a.test/t.html", res)
         Assert.Equal("url(../s.png)", clsUrlUtil.ReplaceUrl("url(http://a.test/s.png)", "http://a.test/", "../", New String() {"("}, New String() {}))
+        'the save folder given with a trailing separator
+        Assert.Equal(res, Encoding.ASCII.GetString(clsUrlUtil.ChgLocalUrl("http://a.test/x/p.html", "http://a.test/", save & "/", "index.html", html, "text/html", Nothing)))
+        'saved file names: an escaped query loses its "?" too, and long queries stay apart
+        Dim name As Func(Of String, String) = Function(url)
+                                                  Dim rel As String = "", q1 As String = "", q2 As String = "", fpath As String = ""
+                                                  clsUrlUtil.RelFilQue(url, save, "index.html", rel, q1, q2, fpath)
+                                                  Return rel
+                                              End Function
+        Assert.Equal("a.test/s.css_v=a+b%20c", name("http://a.test/s.css?v=a+b%20c"))
+        Assert.NotEqual(name("http://a.test/i.png?variant=large-version-for-retina-1"), name("http://a.test/i.png?variant=large-version-for-retina-2"))
     End Sub
 
     <Fact>
@@ -69,6 +79,11 @@ Public Class RuleTests
         Assert.Contains("one.test", google(0))
         Assert.Contains("four.test", google(1))
         Assert.Equal({"http://five.test/"}, links({}, "class=""sb_tlst"""))
+        'a page cut off after a '<' ends the scan
+        File.WriteAllText(page, "<h3 class=""r""><a href=""/url?q=http://one.test/&amp;sa=U"">One</a></h3> 1 < 2")
+        Dim cut As IAsyncResult = Main.BeginInvoke(New Func(Of Object)(Function() getAllRank.Invoke(New frmSearch(), {"file://" & page, New String() {"/url?q="}, "class=""r"""})))
+        Assert.True(cut.AsyncWaitHandle.WaitOne(30000), "the result scan did not end")
+        Assert.Single(CType(Main.EndInvoke(cut), String()))
     End Sub
 
     <Fact>
@@ -94,6 +109,7 @@ Public Class RuleTests
             File.WriteAllText(envXml, "<clsEnvF><UrlLevel>")
             clsEnv.deserialize()
             Assert.Equal(7, clsEnv.Fields.UrlLevel)
+            Assert.Equal("<clsEnvF><UrlLevel>", File.ReadAllText(envXml & ".bak"))     'kept from the next write
             File.Delete(envXml)
             clsEnv.deserialize()
             Assert.Contains("<UrlLevel>7</UrlLevel>", File.ReadAllText(envXml))

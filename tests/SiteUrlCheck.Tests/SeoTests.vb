@@ -62,6 +62,10 @@ Public Class SeoTests
         Assert.Contains(Messages, Function(m) m.Contains("中止しました"))
         Assert.Equal("", Cell("sub/page1.html", "IdxGgl"))
         clsEnv.Fields.SeoAccessDlg = False
+        'Google's result link escapes the "&" of the page's own query
+        CrawlTests.Crawl("http://rank.test/q.html?a=1&b=2")
+        Click(Main.tlbBtnTool_IdxGgl, "Yes", "OK")
+        Assert.Equal("○", CrawlTests.GridCell(Main.dgvNLink, "http://rank.test/q.html?a=1&b=2", "IdxGgl"))
     End Sub
 
     <Fact>

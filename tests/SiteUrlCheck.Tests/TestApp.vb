@@ -4,7 +4,8 @@ Imports System.Reflection
 ''' Runs the program's main window on a UI thread of its own, as the program starts it, and
 ''' answers its modal dialogs the way a user does (a WinForms timer clicks the named button).
 ''' Also starts the search-engine and web-site stand-in (stubs/SearchStub) serving tests/site as
-''' http://site.test/ (and http://site.test:8080/), reached through the ProxyServer setting.
+''' http://site.test/ (and http://site.test:8080/), and the pages made here as http://rank.test/,
+''' reached through the ProxyServer setting.
 ''' </summary>
 Friend Module TestApp
 
@@ -27,6 +28,8 @@ Friend Module TestApp
         For i As Integer = 1 To 12
             File.WriteAllText("rank/p" & i & ".html", "<html><head><title>P" & i & "</title></head><body>" & String.Join(" ", Enumerable.Repeat("rank", i)) & "</body></html>")
         Next
+        'a page whose address has a query, served and indexed as http://rank.test/q.html?a=1&b=2
+        File.WriteAllText("rank/q.html?a=1&b=2", "<html><head><title>Q</title></head><body>query</body></html>")
         Dim stub As Process = Process.Start(New ProcessStartInfo("mono", "../../../../../stubs/SearchStub/bin/Debug/net48/SearchStub.exe " & _
                                             StubPort & " site.test=../../../../site site.test:8080=../../../../site rank.test=rank") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() stub.Kill()

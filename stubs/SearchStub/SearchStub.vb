@@ -7,8 +7,8 @@
 '   www.google.com/search (q, num, start), search.yahoo.co.jp/search (p, n, b), www.bing.com/search
 '   (q, first; 10 a page): "site:prefix" lists the indexed pages under prefix, other words list the pages
 '   whose text holds them, most occurrences first; result links in each engine's page form (Google's
-'   /url?q= escapes the target's query characters); a page
-'   asked for past the last result is the last page again, as the engines answer;
+'   /url?q= escapes the target's query characters); a page asked for past the last result is the
+'   last page again, as the engines answer;
 ' - toolbarqueries.google.com/tbr?...&q=info:URL: PageRank over the indexed link graph, 0 to 10, as
 '   "Rank_1:1:n"; an unknown page gets an empty answer;
 ' - anything else: 404.
@@ -146,7 +146,8 @@ Module SearchStub
         Dim f As String = Sites(u.Authority) & HttpUtility.UrlDecode(u.AbsolutePath)
         If f.EndsWith("/") Then f &= "index.html"
         Dim ext As String = Path.GetExtension(f).ToLower()
-        If File.Exists(f & HttpUtility.UrlDecode(u.Query)) Then f &= HttpUtility.UrlDecode(u.Query)
+        Dim named As String = f & HttpUtility.UrlDecode(u.Query)
+        If File.Exists(named) Then f = named
         If Not File.Exists(f) Then Return Nothing
         Select Case ext
             Case ".html", ".htm" : contentType = "text/html"

@@ -8,11 +8,11 @@ Imports System.Math
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "✖メソッド"
+#Region "URL取得メソッド"
 
     Private Sub GetAllUrl(ByVal dt As DataTable, ByRef idx As Integer, ByVal tpUrl As String, ByVal urTag As String(), ByVal urLvl As Integer, ByVal cnTyp As String(), ByVal cnCgi As Boolean, ByVal lkTyp As String(), ByVal lkCgi As Boolean, ByVal cgExt As String(), ByVal cgQst As Boolean, ByVal noFil As String(), ByVal dgDsp As Boolean)
-        Dim strHIMAX$ = ""
-        Dim strHIMAW$ = ""
+        Dim strHTML$ = ""
+        Dim strWORK$ = ""
         Try
             Dim strTURL As String
             Dim strURL As String
@@ -173,55 +173,55 @@ RE_JUDG:
             If webBT.Length > 0 Then
                 Dim enc_string As String = JudgeCode(webBT, False)
                 If enc_string = "JIS" Then
-                    strHIMAX = System.Text.Encoding.GetEncoding("ISO-2022-JP").GetString(webBT)
+                    strHTML = System.Text.Encoding.GetEncoding("ISO-2022-JP").GetString(webBT)
                 ElseIf enc_string = "EUC" Then
-                    strHIMAX = System.Text.Encoding.GetEncoding("EUC-JP").GetString(webBT)
+                    strHTML = System.Text.Encoding.GetEncoding("EUC-JP").GetString(webBT)
                     Dim chgCode As String
-                    chgCode = GetCharSet(strHIMAX)
+                    chgCode = GetCharSet(strHTML)
                     If chgCode <> "" Then
                         ' GetCharSet returns lowercase, hence ToUpper. If the declared charset is
                         ' unknown, the EUC-JP text is kept.
                         If chgCode.ToUpper <> "EUC-JP" Then
                             Try
-                                strHIMAX = System.Text.Encoding.GetEncoding(chgCode).GetString(webBT)
+                                strHTML = System.Text.Encoding.GetEncoding(chgCode).GetString(webBT)
                             Catch ex As Exception
                             End Try
                         End If
                     End If
                 ElseIf enc_string = "UNICODE" Then
-                    strHIMAX = System.Text.Encoding.GetEncoding("UNICODE").GetString(webBT)
+                    strHTML = System.Text.Encoding.GetEncoding("UNICODE").GetString(webBT)
                 ElseIf enc_string = "UTF7" Then
-                    strHIMAX = System.Text.Encoding.GetEncoding("UTF-7").GetString(webBT)
+                    strHTML = System.Text.Encoding.GetEncoding("UTF-7").GetString(webBT)
                 ElseIf enc_string = "UTF8" Then
-                    strHIMAX = System.Text.Encoding.GetEncoding("UTF-8").GetString(webBT)
+                    strHTML = System.Text.Encoding.GetEncoding("UTF-8").GetString(webBT)
                 Else
-                    strHIMAX = System.Text.Encoding.GetEncoding("SHIFT-JIS").GetString(webBT) ' Encoding.Defaultと同じ
+                    strHTML = System.Text.Encoding.GetEncoding("SHIFT-JIS").GetString(webBT) ' Encoding.Defaultと同じ
                 End If
-                strHIMAW = strHIMAX
+                strWORK = strHTML
                 ' Line ends become LF only, so the tag scan and link texts deal with one newline
                 ' form.
-                strHIMAW = Replace(strHIMAW, vbCrLf, vbLf)
-                strHIMAW = Replace(strHIMAW, vbCr, vbLf)
+                strWORK = Replace(strWORK, vbCrLf, vbLf)
+                strWORK = Replace(strWORK, vbCr, vbLf)
             End If
 
             '===============================================
             'URL一覧よりURL一覧ファイルよりURLを抽出（ここがパフォーマンス要注意）
             '===============================================
             '配列化し改行コードをLFだけにして配列にする
-            If strHIMAW <> "" Then
+            If strWORK <> "" Then
                 '画像属性を置き換える
                 If Not ctypV Is Nothing AndAlso ctypV.IndexOf("css") >= 0 Then
-                    strHIMAW = ChgStyleImgTag(strHIMAW, 0)
+                    strWORK = ChgStyleImgTag(strWORK, 0)
                 Else
-                    strHIMAW = ChgStyleImgTag(strHIMAW, 1)
+                    strWORK = ChgStyleImgTag(strWORK, 1)
                 End If
                 'コメント削除
-                strHIMAW = DeleteComment(strHIMAW)
+                strWORK = DeleteComment(strWORK)
                 'script挿入のscriptタグを削除
-                strHIMAW = DeleteTag(strHIMAW, "script")
+                strWORK = DeleteTag(strWORK, "script")
             End If
             Dim textLink As String = ""      'リンク中の改行テキスト
-            Dim strHIMAV() As String = {}
+            Dim strTAGS() As String = {}
             Dim tagIDX As Integer = -1
             Dim startIDX As Integer = 0
             ' Splits the page into an array of tags and texts. Each tag becomes one element
@@ -230,19 +230,19 @@ RE_JUDG:
             ' after the end of the page. For example, "<a href='x'><img src='y'>Go</a>" gives "<a
             ' href='x'>", "Go", "</a>" and later "<img src='y'>".
             Do
-                Dim idx1 As Integer = strHIMAW.IndexOf("<", startIDX)
+                Dim idx1 As Integer = strWORK.IndexOf("<", startIDX)
                 If idx1 >= 0 Then
-                    Dim idx2 As Integer = strHIMAW.IndexOf(">", startIDX)
+                    Dim idx2 As Integer = strWORK.IndexOf(">", startIDX)
                     If idx2 >= 0 And idx2 > idx1 Then
-                        Dim untrim As String = strHIMAW.Substring(idx1 + 1, idx2 - idx1 - 1)
+                        Dim untrim As String = strWORK.Substring(idx1 + 1, idx2 - idx1 - 1)
                         Dim trimV As String = TagTrim(untrim).Replace(vbLf, " ")
                         Dim lowV As String = trimV.ToLower
                         If tagIDX >= 0 Then
                             'aタグ、titleタグ中はURLを全て配列追加しない
-                            strHIMAV(UBound(strHIMAV)) += strHIMAW.Substring(startIDX, idx1 - startIDX)
+                            strTAGS(UBound(strTAGS)) += strWORK.Substring(startIDX, idx1 - startIDX)
                             If (trimV.ToLower.IndexOf("/a") = 0 Or trimV.ToLower.IndexOf("/title") = 0) Then
-                                ReDim Preserve strHIMAV(UBound(strHIMAV) + 1)
-                                strHIMAV(UBound(strHIMAV)) = "<" + trimV + ">"
+                                ReDim Preserve strTAGS(UBound(strTAGS) + 1)
+                                strTAGS(UBound(strTAGS)) = "<" + trimV + ">"
                                 tagIDX = -1
                             ElseIf (lowV.IndexOf("a ") = 0 AndAlso lowV.IndexOf("href") >= 0) Or lowV = "title" Then
                                 '処理せず
@@ -250,14 +250,14 @@ RE_JUDG:
                                 textLink += vbLf + "<" + trimV + ">"
                             End If
                         Else
-                            ReDim Preserve strHIMAV(UBound(strHIMAV) + 1)
-                            strHIMAV(UBound(strHIMAV)) = "<" + trimV + ">"
+                            ReDim Preserve strTAGS(UBound(strTAGS) + 1)
+                            strTAGS(UBound(strTAGS)) = "<" + trimV + ">"
                         End If
                         startIDX = idx2 + 1
                         If (lowV.IndexOf("a ") = 0 AndAlso lowV.IndexOf("href") >= 0) Or lowV = "title" Then
                             tagIDX = startIDX
-                            ReDim Preserve strHIMAV(UBound(strHIMAV) + 1)
-                            strHIMAV(UBound(strHIMAV)) = ""
+                            ReDim Preserve strTAGS(UBound(strTAGS) + 1)
+                            strTAGS(UBound(strTAGS)) = ""
                         End If
                     ElseIf idx2 >= 0 Then
                         startIDX = idx1
@@ -271,7 +271,7 @@ RE_JUDG:
                     Else
                         ' Deferred tags are appended after the scanned text, and the scan goes on
                         ' from startIDX, so each deferred tag is read once, outside any link text.
-                        strHIMAW &= textLink
+                        strWORK &= textLink
                         textLink = ""
                         tagIDX = -1
                     End If
@@ -279,13 +279,13 @@ RE_JUDG:
                 System.Windows.Forms.Application.DoEvents()
             Loop
 
-            For i1 As Integer = 0 To UBound(strHIMAV)
+            For i1 As Integer = 0 To UBound(strTAGS)
                 ' The title is the first text element that follows an exact "<title>" element.
-                tagIDX = strHIMAV(i1).ToLower.IndexOf("<title>")
+                tagIDX = strTAGS(i1).ToLower.IndexOf("<title>")
                 If tagIDX >= 0 Then
-                    If i1 + 1 <= UBound(strHIMAV) Then
-                        If strHIMAV(i1 + 1).ToLower.IndexOf("<") < 0 Then
-                            dt.Rows(idx)("title") = strHIMAV(i1 + 1)
+                    If i1 + 1 <= UBound(strTAGS) Then
+                        If strTAGS(i1 + 1).ToLower.IndexOf("<") < 0 Then
+                            dt.Rows(idx)("title") = strTAGS(i1 + 1)
                             Exit For
                         End If
                     End If
@@ -295,12 +295,12 @@ RE_JUDG:
             ' Depth limit: pages at level urLvl or deeper keep their title and status but yield no
             ' links.
             If Val(dt.Rows(idx)("Sort")) >= urLvl Then
-                ReDim strHIMAV(-1)
+                ReDim strTAGS(-1)
             End If
 
             Dim strNURL As String = ""
-            For i1 As Integer = 0 To UBound(strHIMAV)
-                Dim strTo As String = GetOneUrl(strURL, strHIMAV(i1), "base", "href")
+            For i1 As Integer = 0 To UBound(strTAGS)
+                Dim strTo As String = GetOneUrl(strURL, strTAGS(i1), "base", "href")
                 If strTo <> "" Then
                     If objURL.Scheme.ToLower <> "file" Then
                         ' A base href without a scheme gets the current page's scheme, except for
@@ -319,19 +319,19 @@ RE_JUDG:
             Next
 
             Dim resMeta As String = ""
-            Dim strHIMAY() As String = {}
-            For i1 As Integer = 0 To UBound(strHIMAV)
-                If strHIMAV(i1) <> "" Then
-                    If strHIMAV(i1).Substring(0, 1) = "<" Then
-                        Dim strHIMAZ() As String
+            Dim strLINKS() As String = {}
+            For i1 As Integer = 0 To UBound(strTAGS)
+                If strTAGS(i1) <> "" Then
+                    If strTAGS(i1).Substring(0, 1) = "<" Then
+                        Dim strUTAG() As String
                         Dim strFRM As String
                         Dim strTYP As String
                         Dim strTXT As String
                         For i2 As Integer = 0 To UBound(urTag)
                             ' Each urTag entry is "tag,attribute[,type]". The added comma makes
                             ' index 2 exist when the type is omitted, leaving the type empty.
-                            strHIMAZ = Split(urTag(i2) & ",", ",")
-                            strFRM = GetOneUrl(strURL, strHIMAV(i1), strHIMAZ(0), strHIMAZ(1))
+                            strUTAG = Split(urTag(i2) & ",", ",")
+                            strFRM = GetOneUrl(strURL, strTAGS(i1), strUTAG(0), strUTAG(1))
                             If strFRM <> "" Then
                                 Dim lowS As String = strFRM.ToLower
                                 ' Script and mail links are dropped, so they never become rows.
@@ -343,8 +343,8 @@ RE_JUDG:
                             ' meta tag is recorded at most once.
                             If i2 = 0 AndAlso strFRM = "" Then
                                 'META TAG REFRESH CHECK
-                                If GetOneUrl(strURL, strHIMAV(i1), "meta", "http-equiv").ToLower = "refresh" Then
-                                    strFRM = GetOneUrl(strURL, strHIMAV(i1), "meta", "content")
+                                If GetOneUrl(strURL, strTAGS(i1), "meta", "http-equiv").ToLower = "refresh" Then
+                                    strFRM = GetOneUrl(strURL, strTAGS(i1), "meta", "content")
                                     ' content="5;URL=next.html" gives "next.html". Without a ";"
                                     ' the result is empty and nothing is recorded.
                                     strFRM = Split(strFRM & ";", ";")(1)
@@ -370,31 +370,31 @@ RE_JUDG:
                                 End If
 
                                 strTXT = ""
-                                If strHIMAZ(0) = "a" Then
-                                    If i1 + 1 <= UBound(strHIMAV) Then
-                                        If strHIMAV(i1 + 1).IndexOf("<") < 0 Then
-                                            strTXT = strHIMAV(i1 + 1)
+                                If strUTAG(0) = "a" Then
+                                    If i1 + 1 <= UBound(strTAGS) Then
+                                        If strTAGS(i1 + 1).IndexOf("<") < 0 Then
+                                            strTXT = strTAGS(i1 + 1)
                                         End If
                                     End If
                                 Else
-                                    strTXT = GetOneUrl(strURL, strHIMAV(i1), strHIMAZ(0), "alt")
+                                    strTXT = GetOneUrl(strURL, strTAGS(i1), strUTAG(0), "alt")
                                 End If
                                 If strTXT <> "" Then
                                     strTXT = System.Web.HttpUtility.HtmlDecode(strTXT.Trim)
                                 End If
-                                strTYP = strHIMAZ(2)
+                                strTYP = strUTAG(2)
 
-                                ReDim Preserve strHIMAY(UBound(strHIMAY) + 1)
-                                strHIMAY(UBound(strHIMAY)) = strFRM & vbTab & strTXT & vbTab & strTYP
+                                ReDim Preserve strLINKS(UBound(strLINKS) + 1)
+                                strLINKS(UBound(strLINKS)) = strFRM & vbTab & strTXT & vbTab & strTYP
                             End If
                             System.Windows.Forms.Application.DoEvents()
                         Next
                     End If
                 End If
             Next
-            For i1 As Integer = 0 To UBound(strHIMAY)
-                Dim stAR() As String = Split(strHIMAY(i1) + vbTab + vbTab, vbTab)
-                If strHIMAY(i1) <> "" Then
+            For i1 As Integer = 0 To UBound(strLINKS)
+                Dim stAR() As String = Split(strLINKS(i1) + vbTab + vbTab, vbTab)
+                If strLINKS(i1) <> "" Then
                     tagIDX = stAR(0).IndexOf("#")
                     If tagIDX = 0 Then
                         stAR(0) = strURL & stAR(0)
@@ -430,12 +430,12 @@ RE_JUDG:
                         Call WriteTraceLog("※※Uriエラー：(URL)" + stAR(0) + "、(FROM URL)" + strURL, Nothing)
                         stAR(0) = ""
                     End Try
-                    strHIMAY(i1) = stAR(0) + vbTab + stAR(1) + vbTab + stAR(2)
+                    strLINKS(i1) = stAR(0) + vbTab + stAR(1) + vbTab + stAR(2)
                 End If
                 System.Windows.Forms.Application.DoEvents()
             Next
-            For i1 As Integer = 0 To UBound(strHIMAY)
-                Dim stXX() As String = Split(strHIMAY(i1) & vbTab & vbTab, vbTab)
+            For i1 As Integer = 0 To UBound(strLINKS)
+                Dim stXX() As String = Split(strLINKS(i1) & vbTab & vbTab, vbTab)
                 Dim idxFRM As Integer = -1
                 Dim idxTIT As Integer = -1
                 Dim idxTYP As Integer = -1
@@ -446,12 +446,12 @@ RE_JUDG:
                     Try
                         '検索URLを―デフォルトの最後の文字列に変更して検索する
                         Dim strDEFF As String = clsEnv.Fields.DefaultIndex
-                        Dim strDLEN As Integer = strDEFF.Length
+                        Dim intDLEN As Integer = strDEFF.Length
                         Dim strSUBS As String = ""
                         If stXX(0).Substring(stXX(0).Length - 1, 1) = "/" Then
                             strSUBS = stXX(0) & clsEnv.Fields.DefaultIndex
-                        ElseIf stXX(0).Substring(stXX(0).Length - strDLEN, strDLEN) = strDEFF Then
-                            strSUBS = stXX(0).Substring(0, stXX(0).Length - strDLEN)
+                        ElseIf stXX(0).Substring(stXX(0).Length - intDLEN, intDLEN) = strDEFF Then
+                            strSUBS = stXX(0).Substring(0, stXX(0).Length - intDLEN)
                             If resMeta = clsEnv.Fields.DefaultIndex Then
                                 strSUBS = ""
                             End If

@@ -260,21 +260,21 @@ Partial Public Class frmMain
                         Loop
 
                         If etag - p > 0 Then
-                            Dim tess As String = ""
-                            tess = res.Substring(0, p) + New String(" "c, etag - p)
+                            Dim blank As String = ""
+                            blank = res.Substring(0, p) + New String(" "c, etag - p)
                             If etag < res.Length Then
-                                tess = tess & res.Substring(etag)
+                                blank = blank & res.Substring(etag)
                             End If
 
-                            Dim thee As String = ""
-                            thee = res.Substring(p, etag - p)
-                            thee = ChgStyleImgTag_sub(thee)
+                            Dim imgs As String = ""
+                            imgs = res.Substring(p, etag - p)
+                            imgs = ChgStyleImgTag_sub(imgs)
 
                             ' The blanked copy keeps every offset, and the img tags built from the
                             ' block go after the end of the text. Example:
                             ' "<style>p{background:url(a.png)}</style>" becomes "<style>", 24
                             ' spaces, "</style>", then "<img src=a.png>" and a line feed.
-                            res = tess & thee
+                            res = blank & imgs
                         End If
                     End If
                 Loop

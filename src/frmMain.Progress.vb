@@ -301,17 +301,17 @@ Partial Public Class frmMain
     ' ****************************************************************
     Private Sub SetProgressTime(msg As String)
 
-        Dim tikcs As Long
+        Dim secs As Long
 
         Try
             '   経過秒数
-            tikcs = (Now().Ticks - ProgressTim) / 10000000
+            secs = (Now().Ticks - ProgressTim) / 10000000
             stsLabel2.Text = msg + "("
-            stsLabel2.Text += "" & Format(Int(tikcs / 3600), "00") & ":"
+            stsLabel2.Text += "" & Format(Int(secs / 3600), "00") & ":"
             ' Mod binds looser than /, so this is (seconds / 60) Mod 60. For 3725 seconds the
             ' label reads 01:02:05. Hours are not wrapped, so the first field can pass 99.
-            stsLabel2.Text += "" & Format(Int(tikcs / 60 Mod 60), "00") & ":"
-            stsLabel2.Text += "" & Format(Int(tikcs Mod 60), "00") & ")"
+            stsLabel2.Text += "" & Format(Int(secs / 60 Mod 60), "00") & ":"
+            stsLabel2.Text += "" & Format(Int(secs Mod 60), "00") & ")"
 
         Catch ex As Exception
         End Try

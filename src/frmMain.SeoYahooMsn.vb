@@ -16,12 +16,12 @@ Partial Public Class frmMain
     ' ********************************************************************************
 
     ' ********************************************************************************
-    '　クラス名　：tlbBtnTool_IdxYah_Yahoo_Click
+    '　クラス名　：tlbBtnTool_IdxYah_Click
     '　適用　　　：INDEX状況調査(Yahoo)ボタン_Click
     '　機能　　　：Yahooから取得する
     '　備考　　　：
     ' ********************************************************************************
-    Private Sub tlbBtnTool_IdxYah_Yahoo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tlbBtnTool_IdxYah.Click
+    Private Sub tlbBtnTool_IdxYah_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tlbBtnTool_IdxYah.Click
         ' Marks each grid URL "○" if it appears among the Yahoo site: results, and "×" if the run
         ' completes without finding it. The marks are also written to the IdxYah column of
         ' DtUrlInfo.
@@ -67,7 +67,7 @@ Partial Public Class frmMain
                     ProgressStart(tlbBtnTool)
 
                     Dim SiteUrl As String = TopPageUrl   '「http://」付き
-                    Dim UrlScbckpass As String = SiteUrl    '[/][/]スラッシュ２つ分も文字数に入るとみなす　[Yahoo][MSN]
+                    Dim SiteDispUrl As String = SiteUrl    '[/][/]スラッシュ２つ分も文字数に入るとみなす　[Yahoo][MSN]
                     If SiteUrl.IndexOf("http://") = 0 Then
                         'パス抽出
                         SiteUrl = SiteUrl.Substring(7)
@@ -80,9 +80,9 @@ Partial Public Class frmMain
                         'パス抽出
                         SiteUrl = SiteUrl.Substring(0, SiteUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                     End If
-                    If UrlScbckpass.EndsWith(clsEnv.Fields.DefaultIndex) Then
+                    If SiteDispUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                         'パス抽出
-                        UrlScbckpass = UrlScbckpass.Substring(0, UrlScbckpass.Length - clsEnv.Fields.DefaultIndex.Length)
+                        SiteDispUrl = SiteDispUrl.Substring(0, SiteDispUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                     End If
 
                     ' After the configured DefaultIndex, these fixed default-page names are also
@@ -96,9 +96,9 @@ Partial Public Class frmMain
                         End If
                     Next
                     For I54 = 0 To DefaultIndex.Length - 1
-                        If UrlScbckpass.EndsWith(DefaultIndex(I54)) Then
+                        If SiteDispUrl.EndsWith(DefaultIndex(I54)) Then
                             'パス抽出
-                            UrlScbckpass = UrlScbckpass.Substring(0, UrlScbckpass.Length - DefaultIndex(I54).Length)
+                            SiteDispUrl = SiteDispUrl.Substring(0, SiteDispUrl.Length - DefaultIndex(I54).Length)
                             Exit For
                         End If
                     Next
@@ -193,10 +193,10 @@ Partial Public Class frmMain
                                 TestUrl = TestUrl.Substring(TestKeyIdx + 3)
                             End If
 
-                            ' UrlScbckpass keeps the scheme, so only links starting with the full
+                            ' SiteDispUrl keeps the scheme, so only links starting with the full
                             ' top-page address count as own-site results. The last such link on
                             ' the page is the page's fingerprint for the stop test below.
-                            If TestUrl.IndexOf(UrlScbckpass) = 0 Then
+                            If TestUrl.IndexOf(SiteDispUrl) = 0 Then
                                 UrlBack_w = TestUrl
                             End If
                             For I33 = 0 To dgvNLink.Rows.Count - 1
@@ -340,7 +340,7 @@ Partial Public Class frmMain
                     ProgressStart(tlbBtnTool)
 
                     Dim SiteUrl As String = TopPageUrl   '「http://」付き
-                    Dim UrlScbckpass As String = SiteUrl    '[/][/]スラッシュ２つ分も文字数に入るとみなす　[Yahoo][MSN]
+                    Dim SiteDispUrl As String = SiteUrl    '[/][/]スラッシュ２つ分も文字数に入るとみなす　[Yahoo][MSN]
                     If SiteUrl.IndexOf("http://") = 0 Then
                         'パス抽出
                         SiteUrl = SiteUrl.Substring(7)
@@ -353,9 +353,9 @@ Partial Public Class frmMain
                         'パス抽出
                         SiteUrl = SiteUrl.Substring(0, SiteUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                     End If
-                    If UrlScbckpass.EndsWith(clsEnv.Fields.DefaultIndex) Then
+                    If SiteDispUrl.EndsWith(clsEnv.Fields.DefaultIndex) Then
                         'パス抽出
-                        UrlScbckpass = UrlScbckpass.Substring(0, UrlScbckpass.Length - clsEnv.Fields.DefaultIndex.Length)
+                        SiteDispUrl = SiteDispUrl.Substring(0, SiteDispUrl.Length - clsEnv.Fields.DefaultIndex.Length)
                     End If
 
                     Dim DefaultIndex() As String = New String() {"index.html", "index.htm", "default.html", "default.htm"}
@@ -367,9 +367,9 @@ Partial Public Class frmMain
                         End If
                     Next
                     For I54 = 0 To DefaultIndex.Length - 1
-                        If UrlScbckpass.EndsWith(DefaultIndex(I54)) Then
+                        If SiteDispUrl.EndsWith(DefaultIndex(I54)) Then
                             'パス抽出
-                            UrlScbckpass = UrlScbckpass.Substring(0, UrlScbckpass.Length - DefaultIndex(I54).Length)
+                            SiteDispUrl = SiteDispUrl.Substring(0, SiteDispUrl.Length - DefaultIndex(I54).Length)
                             Exit For
                         End If
                     Next
@@ -446,7 +446,7 @@ Partial Public Class frmMain
                             TestUrl = HttpUtility.UrlDecode(TestUrl)
 
                             ' Same own-site prefix test as for Yahoo, feeding the same stop test.
-                            If TestUrl.IndexOf(UrlScbckpass) = 0 Then
+                            If TestUrl.IndexOf(SiteDispUrl) = 0 Then
                                 UrlBack_w = TestUrl
                                 '制限枠数も数える　[MSN]
                                 JyokenN = JyokenN + 1

@@ -1,6 +1,6 @@
 Imports System.Security.Cryptography
 Imports System.ComponentModel
-Partial Public Class frmMain ' --> 本部分包含字段定义
+Partial Public Class frmMain
     Inherits Form
 
     Dim EndFlag As Boolean = False '存取是否结束

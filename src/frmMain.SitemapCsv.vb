@@ -672,7 +672,7 @@ Partial Public Class frmMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub tlbBtnIndex_ButtonClick( _
+    Private Sub tlbBtnTool_ButtonClick( _
             ByVal sender As Object, ByVal e As System.EventArgs) _
             Handles tlbBtnTool.ButtonClick
 

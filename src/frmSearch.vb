@@ -87,7 +87,7 @@ Public Class frmSearch
     End Sub
 
     '***イベントプロシージャ**********************************************
-    'プロシージャ名：Sub frmMain_FormClosing
+    'プロシージャ名：Sub frmSearch_FormClosing
     'パラメータ　　：sender:System.Object
     '　　　　　　　：e     :System.Windows.Forms.FormClosingEventArgs
     '機能　　　　　：フォームクロース中イベント処理
@@ -98,7 +98,7 @@ Public Class frmSearch
     'リターン　　　：無し
     'その他　　　　：処理中の場合、中止して終了する
     '**********************************************************************
-    Private Sub frmMain_FormClosing(ByVal sender As Object, _
+    Private Sub frmSearch_FormClosing(ByVal sender As Object, _
                 ByVal e As System.Windows.Forms.FormClosingEventArgs) _
                                                     Handles Me.FormClosing
         Try
@@ -118,7 +118,7 @@ Public Class frmSearch
     End Sub
 
     '***イベントプロシージャ**********************************************
-    'プロシージャ名：Sub frmMain_FormClosed
+    'プロシージャ名：Sub frmSearch_FormClosed
     'パラメータ　　：sender:System.Object
     '　　　　　　　：e     :System.Windows.Forms.FormClosedEventArgs
     '機能　　　　　：フォームクローズ中イベント処理
@@ -129,7 +129,7 @@ Public Class frmSearch
     'リターン　　　：無し
     'その他　　　　：無し
     '**********************************************************************
-    Private Sub frmMain_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) _
+    Private Sub frmSearch_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) _
                                                                                                     Handles Me.FormClosed
 
         Try

@@ -250,7 +250,7 @@ Public Class clsEnv
 
             '----------------------------------
             'バージョンアップに伴うパラメータ上書き用
-            If Fields.VersionDate < 20090919000000 Then
+            If Fields.VersionDate < VersionDateOrg Then
                 Fields.VersionDate = VersionDateOrg
 
                 serialize()

@@ -301,8 +301,7 @@ Friend Class clsUrlUtil
     ) As String
 
         Dim sbHtml As New System.Text.StringBuilder(htm_org)
-        Dim lll As String
-        lll = CInt(0)
+        Dim matchLen As Integer = 0
         Dim stp As Integer = 0
         Dim p As Integer = 0
         '検索元文字列
@@ -313,9 +312,9 @@ Friend Class clsUrlUtil
         Dim i As Integer
         Dim s1l As Integer
         Dim s2l As Integer
-        p = clsUrlUtil.IndexOfUrl(sbHtml, sbSrc, stp, lll)
+        p = clsUrlUtil.IndexOfUrl(sbHtml, sbSrc, stp, matchLen)
         Do While p >= 0
-            stp = p + lll
+            stp = p + matchLen
             '直前条件検証
             ef = False
             For i = 0 To UBound(sep1)
@@ -331,7 +330,7 @@ Friend Class clsUrlUtil
                 '直後条件検証
                 For i = 0 To UBound(sep2)
                     s2l = sep2(i).Length
-                    s1 = sbHtml.ToString(p + lll, sbHtml.Length - (p + lll))
+                    s1 = sbHtml.ToString(p + matchLen, sbHtml.Length - (p + matchLen))
                     s2 = s1.TrimStart
                     If s1.Length >= s2l Then s1 = s1.Substring(0, s2l)
                     If s2.Length >= s2l Then s2 = s2.Substring(0, s2l)
@@ -339,11 +338,11 @@ Friend Class clsUrlUtil
                 Next
             End If
             If ef Then
-                sbHtml.Remove(p, CInt(lll))
+                sbHtml.Remove(p, matchLen)
                 sbHtml.Insert(p, dst, 1)
                 stp = p + dst.Length
             End If
-            p = clsUrlUtil.IndexOfUrl(sbHtml, sbSrc, stp, lll)
+            p = clsUrlUtil.IndexOfUrl(sbHtml, sbSrc, stp, matchLen)
         Loop
         Return sbHtml.ToString
     End Function
@@ -352,7 +351,7 @@ Friend Class clsUrlUtil
           ByVal html_org As System.Text.StringBuilder _
         , ByVal src As System.Text.StringBuilder _
         , ByVal stp As Integer _
-        , ByRef lll As Integer _
+        , ByRef matchLen As Integer _
     ) As Integer
         For i1 As Integer = stp To html_org.Length - 1
             Dim i2 As Integer
@@ -385,7 +384,7 @@ Friend Class clsUrlUtil
             Next
             '見つかった場合
             If ef Then
-                lll = i2 - i1
+                matchLen = i2 - i1
                 Return i1
             End If
         Next
@@ -407,7 +406,7 @@ Friend Class clsUrlUtil
             fs = System.IO.File.Open(fpath, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             br = New System.IO.BinaryReader(fs)
             ReDim dt(CInt(fs.Length - 1))
-            br.Read(dt, 0, CInt(dt.Length))
+            br.Read(dt, 0, dt.Length)
             Return dt
         Catch ex As Exception
             Throw ex

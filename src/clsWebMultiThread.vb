@@ -269,7 +269,7 @@ Public Class clsWebMultiThread
                                     ' seconds. With WebTimeout = 30, the thread is killed once
                                     ' more than 40 seconds have passed. This leaves a 10-second
                                     ' margin beyond the request's own timeout.
-                                    tms = CLng(tms / 10000000)
+                                    tms = CLng(tms / TimeSpan.TicksPerSecond)
                                     If tms > Fields.WebTimeout + 10 Then
                                         Try
                                             WMultiVal(i).thr.Abort()
@@ -511,7 +511,7 @@ toNext:
                     Next
                 End If
 
-                res = CType(stReq.GetResponse(), WebResponse)
+                res = stReq.GetResponse()
 
                 'Cookie処理
                 If CookieFlg Then
@@ -736,9 +736,9 @@ toNext:
             Else
                 Dim stReq As HttpWebRequest
                 stReq = CType(HttpWebRequest.Create(url), HttpWebRequest)
-                CType(stReq, HttpWebRequest).AutomaticDecompression = DecompressionMethods.GZip
+                stReq.AutomaticDecompression = DecompressionMethods.GZip
 
-                CType(stReq, HttpWebRequest).UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
+                stReq.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
 
                 stReq.Timeout = Fields.WebTimeout * 1000
 
@@ -757,7 +757,7 @@ toNext:
 
                 ' Any error status throws, so only a response that does not throw counts as
                 ' existing.
-                res = CType(stReq.GetResponse(), WebResponse)
+                res = stReq.GetResponse()
             End If
             Return True
 File:
@@ -795,9 +795,9 @@ File:
                 Dim stReq As HttpWebRequest
                 stReq = CType(HttpWebRequest.Create(url), HttpWebRequest)
 
-                CType(stReq, HttpWebRequest).AutomaticDecompression = DecompressionMethods.GZip
+                stReq.AutomaticDecompression = DecompressionMethods.GZip
 
-                CType(stReq, HttpWebRequest).UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
+                stReq.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
 
                 stReq.Timeout = Fields.WebTimeout * 1000
 
@@ -814,7 +814,7 @@ File:
                     End If
                 End If
 
-                res = CType(stReq.GetResponse(), WebResponse)
+                res = stReq.GetResponse()
                 ' This can be -1 when the server sends no length. Any failure returns 0.
                 Return res.ContentLength
             End If
@@ -857,9 +857,9 @@ File:
                 Dim stReq As HttpWebRequest
                 stReq = CType(HttpWebRequest.Create(url), HttpWebRequest)
 
-                CType(stReq, HttpWebRequest).AutomaticDecompression = DecompressionMethods.GZip
+                stReq.AutomaticDecompression = DecompressionMethods.GZip
 
-                CType(stReq, HttpWebRequest).UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
+                stReq.UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 5.1; GTB6; .NET CLR 1.1.4322; .NET CLR 2.0.50727)"
 
                 stReq.Timeout = Fields.WebTimeout * 1000
 
@@ -876,7 +876,7 @@ File:
                     End If
                 End If
 
-                res = CType(stReq.GetResponse(), WebResponse)
+                res = stReq.GetResponse()
                 Return res.ResponseUri.AbsoluteUri
             End If
 
@@ -931,7 +931,7 @@ File:
             Dim stReq As WebRequest
             If reqUri.Scheme = "file" Then
                 stReq = CType(FileWebRequest.Create(url), FileWebRequest)
-                res = CType(stReq.GetResponse(), WebResponse)
+                res = stReq.GetResponse()
             Else
                 stReq = CType(HttpWebRequest.Create(url), HttpWebRequest)
 
@@ -957,7 +957,7 @@ File:
                     End If
                 End If
 
-                res = CType(stReq.GetResponse(), WebResponse)
+                res = stReq.GetResponse()
             End If
 
             sts = res.GetResponseStream()

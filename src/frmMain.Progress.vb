@@ -142,14 +142,13 @@ Partial Public Class frmMain
         End If
 
         '   回避処理
-        Dim iEnabled As Integer
-        ' The values are DataGridViewColumnSortMode numbers: 0 is NotSortable and 1 is Automatic.
+        Dim iEnabled As DataGridViewColumnSortMode
         ' Header sorting is blocked while a run is active. Enabling sets Automatic on every
         ' column, whatever mode it had before.
         If flg = False Then
-            iEnabled = 0
+            iEnabled = DataGridViewColumnSortMode.NotSortable
         Else
-            iEnabled = 1
+            iEnabled = DataGridViewColumnSortMode.Automatic
         End If
 
         For i As Integer = 0 To dgvNLink.Columns.Count - 1
@@ -305,7 +304,7 @@ Partial Public Class frmMain
 
         Try
             '   経過秒数
-            secs = (Now().Ticks - ProgressTim) / 10000000
+            secs = (Now().Ticks - ProgressTim) / TimeSpan.TicksPerSecond
             stsLabel2.Text = msg + "("
             stsLabel2.Text += "" & Format(Int(secs / 3600), "00") & ":"
             ' Mod binds looser than /, so this is (seconds / 60) Mod 60. For 3725 seconds the
@@ -430,7 +429,7 @@ CBO_FIN:
                 ' read again on every pass, so the value can drop if the row total grows.
                 ' ProgressNum never exceeds Count inside the loop, so the result stays within 0 to
                 ' 100.
-                pNum = (ProgressNum ^ 1) * 100 / ((DtUrlInfo.Rows.Count ^ 2) / ProgressNum)
+                pNum = ProgressNum * 100 / ((DtUrlInfo.Rows.Count ^ 2) / ProgressNum)
                 ' Value is set only when it changes, which avoids a redundant repaint on every
                 ' row.
                 If stsProgress.Value <> pNum Then
@@ -484,7 +483,7 @@ CBO_FIN:
                                 ' This uses the same squared ratio as the crawl loop. When i is 0
                                 ' the math is floating point, so Count² / 0 is infinity and 0
                                 ' divided by infinity is 0. For example, 3 of 10 gives 9.
-                                pNum = (i ^ 1) * 100 / ((DtUrlInfo.Rows.Count ^ 2) / i)
+                                pNum = i * 100 / ((DtUrlInfo.Rows.Count ^ 2) / i)
                                 If stsProgress.Value <> pNum Then
                                     stsProgress.Value = pNum
                                 End If

@@ -1266,7 +1266,7 @@ Public Class frmSearch
 
             ' Ticks are 100 ns, so there are 10,000,000 per second. Example: 3725 s gives
             ' 01:02:05. Hours are not capped, so 100 hours shows three digits.
-            Dim ts As Long = CLng((Now.Ticks - ProgressTim) / 10000000)
+            Dim ts As Long = CLng((Now.Ticks - ProgressTim) / TimeSpan.TicksPerSecond)
             stsLabel2.Text = msg & "("
             stsLabel2.Text = stsLabel2.Text & "" & Format(Int(ts / 3600), "00") & ":"
             stsLabel2.Text = stsLabel2.Text & "" & Format(Int(ts / 60 Mod 60), "00") & ":"
@@ -1523,7 +1523,7 @@ Public Class frmSearch
                 i1 = i2 + tag.Length
                 'コメント開始から、逆順にスキャン、"<"を検索
                 ' 　→　<前は、スペースのみ<=有効
-                Dim p1 As String
+                Dim p1 As Integer
                 Dim st2 As String = change.Substring(0, i2).TrimEnd
                 p1 = st2.LastIndexOf("<")
                 If p1 = st2.Length - 1 Then
@@ -1532,12 +1532,12 @@ Public Class frmSearch
                         i3 = change.IndexOf(tag, i1)
                         If i3 < 0 Then i3 = change.Length : i1 = i3 : Exit Do
                         i1 = i3 + tag.Length
-                        Dim p2 As String
+                        Dim p2 As Integer
                         st2 = change.Substring(0, i3).TrimEnd
                         p2 = st2.LastIndexOf("/")
                         If p2 = st2.Length - 1 Then
                             st2 = change.Substring(i3 + tag.Length).TrimStart
-                            Dim i4 As String
+                            Dim i4 As Integer
                             i4 = st2.IndexOf(">")
                             If i4 = 0 Then
                                 ' st2 begins with the '>', so this is the index just past it.

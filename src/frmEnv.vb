@@ -19,8 +19,8 @@ Public Class frmEnv
             Try
                 ' BaseDirectory ends with a path separator, so appending "Log" gives the Log
                 ' folder under the application directory.
-                Dim LogFolder As String = System.AppDomain.CurrentDomain.BaseDirectory
-                Dim TmpFolder As String = LogFolder & "Log"
+                Dim AppFolder As String = System.AppDomain.CurrentDomain.BaseDirectory
+                Dim LogFolder As String = AppFolder & "Log"
 
                 ' Uses tomorrow's day of the month. On the 14th the pattern is
                 ' CheckUrlAndLink_15*.log, and on the last day of a month it wraps to "01". Only
@@ -29,7 +29,7 @@ Public Class frmEnv
                 ' GetFiles throws if the Log folder does not exist. That error and any failed
                 ' delete end up in the empty Catch, so the form still loads.
                 Dim files As String() = _
-                    System.IO.Directory.GetFiles(TmpFolder, "CheckUrlAndLink_" & dd.ToString("dd") & "*.log")
+                    System.IO.Directory.GetFiles(LogFolder, "CheckUrlAndLink_" & dd.ToString("dd") & "*.log")
 
                 For Each f As String In files
                     System.IO.File.Delete(f)

@@ -80,9 +80,7 @@ Partial Public Class frmMain
     '----------------------------------------------------------------------------------------------
     Private Function GetDirUrl(ByVal url As String) As String
         Try
-            Dim degUrl As String
-            degUrl = New Uri(New Uri(url), ".").AbsoluteUri
-            Return (GetHoseiUrl(degUrl, False))
+            Return (GetHoseiUrl(New Uri(New Uri(url), ".").AbsoluteUri, False))
         Catch ex As Exception
             SystemError(System.Reflection.MethodBase.GetCurrentMethod().Name, ex, False)
         End Try

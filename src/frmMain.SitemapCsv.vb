@@ -94,7 +94,7 @@ Partial Public Class frmMain
                 Dim SiteHtmName As String = System.IO.Path.GetFileNameWithoutExtension(dlgSaveFile.FileName)
                 ' The extension comes from the chosen name, so a name saved under "All files"
                 ' keeps its own extension when the path is rebuilt below.
-                Dim SiteHtmExe As String = System.IO.Path.GetExtension(dlgSaveFile.FileName)
+                Dim SiteHtmExt As String = System.IO.Path.GetExtension(dlgSaveFile.FileName)
 
                 Dim nNum As Integer = 0
                 Dim SiteHtm As String = SiteHtmName
@@ -110,7 +110,7 @@ Partial Public Class frmMain
 
                 ' Shift-JIS must match the charset declared in the meta tag below. False
                 ' overwrites an existing file instead of appending.
-                srw = New System.IO.StreamWriter(WOutPath & "\" & SiteHtm & SiteHtmExe, False, System.Text.Encoding.GetEncoding("SHIFT-JIS"))
+                srw = New System.IO.StreamWriter(WOutPath & "\" & SiteHtm & SiteHtmExt, False, System.Text.Encoding.GetEncoding("SHIFT-JIS"))
 
                 srw.WriteLine("<html>")
 

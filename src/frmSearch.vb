@@ -1378,13 +1378,13 @@ Public Class frmSearch
                     End If
 
                     ctgk = tag_ed + 1
-                    Dim ctgk2 As String = tag_t.ToLower
-                    If ctgk2.Length >= 2 Then
-                        ctgk2 = ctgk2.Substring(0, 2)
+                    Dim tag_h As String = tag_t.ToLower
+                    If tag_h.Length >= 2 Then
+                        tag_h = tag_h.Substring(0, 2)
                     End If
                     ' Only "<a " followed by attributes starts a capture. A bare "<a>" stays a tag
                     ' entry, and its text is not kept.
-                    If ctgk2 = "a " Or tag_t.ToLower = "title" Then       '<a>
+                    If tag_h = "a " Or tag_t.ToLower = "title" Then       '<a>
                         bpt1 = ctgk
                         ReDim Preserve tabs(UBound(tabs) + 1)
                         tabs(UBound(tabs)) = ""
@@ -1407,7 +1407,7 @@ Public Class frmSearch
             ' chWrd1, and an entry containing chWrd2 has been seen since the previous link that
             ' had an href. The link's own tag counts as one of those entries. An empty chWrd1 or
             ' an empty chWrd2 drops that condition.
-            Dim ret4() As String = New String() {}
+            Dim retUrls() As String = New String() {}
             For ii = 0 To UBound(tabs)
 
                 '確認文字列一致した場合保存
@@ -1426,8 +1426,8 @@ Public Class frmSearch
                 End If
 
                 '<a>タグのhref取得
-                Dim url_tam As String = GetOneUrl(url, tabs(ii), "a", "href")
-                If url_tam <> "" Then
+                Dim url_href As String = GetOneUrl(url, tabs(ii), "a", "href")
+                If url_href <> "" Then
 
                     'URLの次の文字列取得
                     Dim word1 As String = ""
@@ -1445,8 +1445,8 @@ Public Class frmSearch
 
                     '次の文字列を保存
                     If jj > UBound(chWrd1) And bMatch = True Then
-                        ReDim Preserve ret4(UBound(ret4) + 1)
-                        ret4(UBound(ret4)) = url_tam
+                        ReDim Preserve retUrls(UBound(retUrls) + 1)
+                        retUrls(UBound(retUrls)) = url_href
                     End If
                     bMatch = False
                 End If
@@ -1456,7 +1456,7 @@ Public Class frmSearch
             Next
 
             '戻り値は配列
-            Return ret4
+            Return retUrls
 
         Catch ex As Exception
             ' The calling GetRank method's Catch reports the failure and sets CancelFlag.
